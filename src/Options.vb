@@ -38,6 +38,7 @@
     Public Shared KeepCustomUpperCase As Boolean
     Public Shared AddNewLineToImages As Boolean
     Public Shared Custom As String
+    Public Shared UseWide As Boolean
     Private Shared FontConverter As New System.Drawing.FontConverter
 
     Public Shared Sub LoadOptions()
@@ -158,7 +159,7 @@
             reg.SetValue("Columns" & i, Columns(i))
         Next
         For i As Integer = 0 To ColumnsVisible.Length - 1
-            reg.SetValue("ColumnVisible" & i, ColumnsVisible(i))
+            reg.SetValue("Column" & i & "Visible", ColumnsVisible(i))
         Next
         reg.SetValue("Custom", Custom)
     End Sub

@@ -1,3 +1,4 @@
+Imports vCardOrganizer.Options
 Public Class frmAbout
 
     Sub New()

@@ -37,9 +37,9 @@ Partial Public Class frmDataView
         CreateFields()
 
         ' create printing document
-        DoPrinting = New Printing.PrintDocument
+        myDoc = New Printing.PrintDocument
         ' FileInfo must be set on the stream, since its Name becomes the print document name.
-        DoPrinting.DocumentName = vCardStream.FileInfo.Name
+        myDoc.DocumentName = vCardStream.FileInfo.Name
     End Sub
 
     Private Sub AddCaption(ByVal caption As String, ByVal x As Integer, Optional ByVal colorIndex As Integer = 0)
@@ -51,9 +51,8 @@ Partial Public Class frmDataView
         lblCaption.Width = ClientLeft - 3
         lblCaption.Height = 25
         If colorIndex > 0 Then
-            ' The index wraps around the palette: with 5 colors, index 7 uses Colors(2). Colors
-            ' must be non-empty whenever colorIndex is above 0.
-            lblCaption.ForeColor = Colors(colorIndex Mod Colors.Length)
+            ' The index wraps around the palette: with 5 colors, index 7 uses vColor(2).
+            lblCaption.ForeColor = vColor(colorIndex Mod vColor.Length)
         End If
         Me.pnlClient.Controls.Add(lblCaption)
     End Sub
@@ -65,7 +64,7 @@ Partial Public Class frmDataView
         lbl.Left = 3
         lbl.Width = ClientLeft - 3
         lbl.Tag = vItem
-        AddHandler lbl.LinkClicked, AddressOf linkLabel_linkClicked
+        AddHandler lbl.LinkClicked, AddressOf Link_LinkClicked
         Me.pnlClient.Controls.Add(lbl)
     End Sub
 
@@ -98,18 +97,18 @@ Partial Public Class frmDataView
             y += ClientStep
         End If
 
-        AddHandler tb.ChangedByUser, AddressOf TextBoxPlus_ChangedByUser
+        AddHandler tb.ChangedByUser, AddressOf ChangedByUser
         Me.pnlClient.Controls.Add(tb)
 
         ' The Tag and vItemValueIndex identify which item and which of its values this box edits.
         tb.Tag = v
         tb.vItemValueIndex = vItemValueIndex
 
-        ' AllowSearchFields is read as each box is created. Changing it later does not affect
+        ' NotImportMode is read as each box is created. Changing it later does not affect
         ' boxes already on the panel.
-        If AllowSearchFields Then
-            AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
-            AddHandler tb.KeyDown, AddressOf TextBox_KeyDown
+        If NotImportMode Then
+            AddHandler tb.KeyPress, AddressOf NewVitemKeyPress
+            AddHandler tb.KeyDown, AddressOf NewVitemKeyDown
         End If
 
     End Sub

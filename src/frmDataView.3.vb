@@ -125,56 +125,56 @@ Partial Public Class frmDataView
                 Case vCardDAL.Types.BEGIN
                 Case vCardDAL.Types.REV
                     ' REV and VERSION are shown outside the panel and take no row.
-                    UpdateREV(vItem.Value)
+                    REV_Update(vItem.Value)
                 Case vCardDAL.Types.VERSION
                     StatusBar.Items(2).Text = vItem.Value
                 Case vCardDAL.Types.ORG
-                    CreateStringLabel(vItem.displaylabel, position, groupIndex)
+                    AddCaption(vItem.displaylabel, position, groupIndex)
                     ' ORG is split into three equal columns. For example, a 700 pixel panel with
                     ' ClientLeft 100 gives Round(500 / 3) = 167 each.
                     Dim columnWidth As Long = Math.Round((pnlClient.Width - ClientLeft - 100) / 3)
                     ' Fields are read-only whenever the card has a vCardError.
-                    CreateFieldTextBox(vItem, vItem.GetValue(0), False, vCard.vCardError > 0, position, StringCompanyName, 0, columnWidth, 0)
-                    CreateFieldTextBox(vItem, vItem.GetValue(1), False, vCard.vCardError > 0, position, StringDepartment, columnWidth, columnWidth, 1)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(0), False, vCard.vCardError > 0, position, StringCompanyName, 0, columnWidth, 0)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(1), False, vCard.vCardError > 0, position, StringDepartment, columnWidth, columnWidth, 1)
                     CreateAndConfigureControl(vItem, vItem.GetValue(2), False, vCard.vCardError > 0, position, StringOrganizationalUnit, 2 * columnWidth, columnWidth, 2)
                     position += ClientStep
                 Case vCardDAL.Types.N
-                    CreateStringLabel(vItem.displaylabel, position, groupIndex)
-                    CreateFieldTextBox(vItem, vItem.GetValue(0), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSurname & languageText, 0, 90, 0)
+                    AddCaption(vItem.displaylabel, position, groupIndex)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(0), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSurname & languageText, 0, 90, 0)
                     ' When quoted-printable boxes are multiline and push position down, this pulls
                     ' it back by one ClientStep so the next name part stays on the same row. The
                     ' last part keeps its extra step so the following row clears the taller boxes.
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateFieldTextBox(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringName & languageText, 90, 90, 1)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringName & languageText, 90, 90, 1)
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateFieldTextBox(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringAdditionalnames & languageText, 180, 90, 2)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringAdditionalnames & languageText, 180, 90, 2)
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateFieldTextBox(vItem, vItem.GetValue(3), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringPrefixes & languageText, 270, 50, 3)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(3), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringPrefixes & languageText, 270, 50, 3)
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateFieldTextBox(vItem, vItem.GetValue(4), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSuffixes & languageText, 320, 50, 4)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(4), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSuffixes & languageText, 320, 50, 4)
                     position += ClientStep
                 Case vCardDAL.Types.ADR
-                    CreateStringLabel(vItem.displaylabel, position, groupIndex)
+                    AddCaption(vItem.displaylabel, position, groupIndex)
                     CreateAndConfigureControl(vItem, vItem.GetValue(0), False, vCard.vCardError > 0, position, StringPostbox)
                     ' Address lines are stacked with a smaller step than other rows.
                     position += ClientStep - ClientStepSmall
-                    CreateFieldTextBox(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringExtension, 0, 0, 1)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringExtension, 0, 0, 1)
                     position += ClientStep - ClientStepSmall
-                    CreateFieldTextBox(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringStreet, 0, 0, 2)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringStreet, 0, 0, 2)
                     position += ClientStep - ClientStepSmall
-                    CreateFieldTextBox(vItem, vItem.GetValue(3), False, vCard.vCardError > 0, position, StringCity, 0, 0, 3)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(3), False, vCard.vCardError > 0, position, StringCity, 0, 0, 3)
                     position += ClientStep - ClientStepSmall
                     ' Region, zip code and country share one row at offsets 0, 100 and 150.
-                    CreateFieldTextBox(vItem, vItem.GetValue(4), False, vCard.vCardError > 0, position, StringRegion, 0, 100, 4)
-                    CreateFieldTextBox(vItem, vItem.GetValue(5), False, vCard.vCardError > 0, position, StringZipcode, 100, 50, 5)
-                    CreateFieldTextBox(vItem, vItem.GetValue(6), False, vCard.vCardError > 0, position, StringCountry, 150, 160, 6)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(4), False, vCard.vCardError > 0, position, StringRegion, 0, 100, 4)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(5), False, vCard.vCardError > 0, position, StringZipcode, 100, 50, 5)
+                    CreateAndConfigureControl(vItem, vItem.GetValue(6), False, vCard.vCardError > 0, position, StringCountry, 150, 160, 6)
                     position += ClientStep
                 Case vCardDAL.Types.FN
-                    CreateStringLabel(vItem.displaylabel, position, groupIndex)
+                    AddCaption(vItem.displaylabel, position, groupIndex)
                     CreateAndConfigureControl(vItem, vItem.Value, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringFullName & languageText)
                     position += ClientStep
                 Case vCardDAL.Types.AGENT
-                    CreateFieldPictureBoxVcard(StringAgent, position, vItem)
+                    AddFieldLink(StringAgent, position, vItem)
                     position += ClientStep
                 Case vCardDAL.Types.PHOTO, vCardDAL.Types.LOGO
                     ' For URL or URI locations only the link text is shown, so nothing is fetched
@@ -183,7 +183,7 @@ Partial Public Class frmDataView
                         'create a textbox with only a hyperlink
                         'it is strange to show a photo that is located somewhere on a website
                         'so no preview, to prevent network transportations
-                        CreateStringLabel(vItem.displaylabel, position, groupIndex)
+                        AddCaption(vItem.displaylabel, position, groupIndex)
                         CreateAndConfigureControl(vItem, vItem.GetStringValue, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringURL & languageText)
                         position += ClientStep
                     Else
@@ -198,7 +198,7 @@ Partial Public Class frmDataView
                         End Try
 
                         Dim Pic As New PictureBoxPlus(vItem)
-                        CreateStringLabel(vItem.displaylabel, position, groupIndex)
+                        AddCaption(vItem.displaylabel, position, groupIndex)
                         Pic.Top = position
                         Pic.Left = ClientLeft
                         ' Image.FromStream needs its stream to stay open for as long as the image
@@ -219,17 +219,17 @@ Partial Public Class frmDataView
                     End If
                 Case vCardDAL.Types.SOUND
                     If vItem.valuelocation = vCardDAL.ValueLocations.URL Or vItem.valuelocation = vCardDAL.ValueLocations.URI Then
-                        CreateStringLabel(vItem.displaylabel, position, groupIndex)
+                        AddCaption(vItem.displaylabel, position, groupIndex)
                         CreateAndConfigureControl(vItem, vItem.GetStringValue, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringSoundURL & languageText)
                         position += ClientStep
                     Else
-                        CreateFieldPictureBoxVcard(StringSound, position, vItem)
+                        AddFieldLink(StringSound, position, vItem)
                         position += ClientStep
                     End If
 
 
                 Case Else
-                    CreateStringLabel(vItem.displaylabel, position, groupIndex)
+                    AddCaption(vItem.displaylabel, position, groupIndex)
                     Dim txb As New TextBoxPlusWithProps(vItem)
 
                     If vCard.vCardError > 0 Then txb.ReadOnly = True
@@ -277,9 +277,9 @@ Partial Public Class frmDataView
             mnuSave.Enabled = False
             ToolStripButtonSave.Enabled = False
         End If
-        ' CreateFields always ends with vItemChanged False, so callers that edit the card must set
+        ' CreateFields always ends with HasChanged False, so callers that edit the card must set
         ' it after calling CreateFields, not before.
-        vItemChanged = False
+        HasChanged = False
         pnlClient.Select()
 
         Return True
@@ -370,14 +370,14 @@ Partial Public Class frmDataView
         CreateFields()
         UpdateREV()
         ' Set after CreateFields, which clears the flag.
-        vItemChanged = True
+        HasChanged = True
     End Sub
     Private Sub ErasevItem(sender As Object, ByVal vItem As vCardDAL.vItem)
         vCardStream.vCardCollection(vCardIndex).vitems.Remove(vItem)
         CreateFields()
         UpdateREV()
         ' Set after CreateFields, which clears the flag.
-        vItemChanged = True
+        HasChanged = True
     End Sub
     ''' <summary>
     ''' The argument is inverted: True disables both buttons and False enables them.
@@ -391,7 +391,7 @@ Partial Public Class frmDataView
         save()
     End Sub
     Private Sub ToolStripButtonRefresh_Click(sender As Object, e As EventArgs) Handles ToolStripButtonRefresh.Click
-        AskAndRefresh(True, True)
+        View_Refresh(True, True)
     End Sub
 
     Private Sub mnuGoToFirst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGoToFirst.Click
@@ -403,12 +403,12 @@ Partial Public Class frmDataView
     Private Sub ShowFirst()
         FormToolStrip.Select()
 
-        If vItemChanged Then
+        If HasChanged Then
             If MessageBox(StringSaveBefore, StringSave, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 ' If saving fails, the move is cancelled and the current card stays shown.
                 If Not save() Then Exit Sub
             Else
-                AskAndRefresh(False, False)
+                View_Refresh(False, False)
             End If
 
         End If
@@ -425,11 +425,11 @@ Partial Public Class frmDataView
     Private Sub ShowPrev()
         FormToolStrip.Select()
 
-        If vItemChanged Then
+        If HasChanged Then
             If MessageBox(StringSaveBefore, StringSave, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 If Not save() Then Exit Sub
             Else
-                AskAndRefresh(False, False)
+                View_Refresh(False, False)
             End If
 
         End If
@@ -440,10 +440,10 @@ Partial Public Class frmDataView
         CreateFields()
     End Sub
     Private Sub mnuGoToNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGoToNext.Click
-        ShowNext()
+        BtnNext()
     End Sub
     Private Sub ToolStripButtonNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButtonNext.Click
-        ShowNext()
+        BtnNext()
     End Sub
 
 #End Region

@@ -168,7 +168,7 @@ Partial Public Class frmDataView
         End Try
     End Function
 
-    Private Sub Form_Closing(ByVal a As Object, ByVal b As CancelEventArgs)
+    Private Sub Form_Closing(ByVal a As Object, ByVal b As CancelEventArgs) Handles Me.Closing
         FormToolStrip.Select()
         If HasChanged Then  'save data on close
             If MessageBox("MsgClose", "MsgTitleClose", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -252,10 +252,10 @@ Partial Public Class frmDataView
             Return
         End If
 
-        If dlgFile.ShowDialog = DialogResult.OK Then
+        If savFileDialog.ShowDialog = DialogResult.OK Then
             SyncLock Me
                 Try
-                    vCardStream.SaveAs(dlgFile.FileName) 'Saves the vCard
+                    vCardStream.SaveAs(savFileDialog.FileName) 'Saves the vCard
                 Catch ex As Exception
                     MessageBox(ex.Message, "error", 0, MessageBoxIcon.Error)
                     Return
@@ -264,7 +264,7 @@ Partial Public Class frmDataView
 
             HasChanged = False
             ' Later saves go to the new path.
-            vCardStream.FileInfo = New FileInfo(dlgFile.FileName)
+            vCardStream.FileInfo = New FileInfo(savFileDialog.FileName)
             Me.Text = vCardStream.FileInfo.Name
         End If
     End Sub
@@ -277,16 +277,16 @@ Partial Public Class frmDataView
 
         ' The default export name is the card's FN with invalid path characters removed, falling
         ' back to N when that is empty.
-        dlgFile.FileName = vCardStream.vCardCollection(vCardIndex).GetFN.Replace(vCardOrganizer.Path.Invalid, "")
+        savFileDialog.FileName = String.Concat(vCardStream.vCardCollection(vCardIndex).GetFN.Split(Path.GetInvalidFileNameChars))
 
-        If dlgFile.FileName = "" Then
-            dlgFile.FileName = vCardStream.vCardCollection(vCardIndex).GetN.Replace(vCardOrganizer.Path.Invalid, "")
+        If savFileDialog.FileName = "" Then
+            savFileDialog.FileName = String.Concat(vCardStream.vCardCollection(vCardIndex).GetN.Split(Path.GetInvalidFileNameChars))
         End If
 
-        If dlgFile.ShowDialog = DialogResult.OK Then
+        If savFileDialog.ShowDialog = DialogResult.OK Then
             ' Exports only the current card. Unlike Save As, FileInfo, the title and HasChanged
             ' stay as they were.
-            vCardStream.SaveAs(dlgFile.FileName, vCardIndex) 'Saves the vCard
+            vCardStream.SaveAs(savFileDialog.FileName, vCardIndex) 'Saves the vCard
         End If
     End Sub
 
@@ -348,24 +348,24 @@ Partial Public Class frmDataView
     End Sub
 
     Private Sub mnuPrintPreview_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuPrintPreview.Click
-        PrintPreview_Dialog()
+        mnuPrintPreview_Click()
     End Sub
 
     Private Sub mnuPageSetup_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuPageSetup.Click
         Dim PrintSetup As New PageSetupDialog With {
-            .PrinterSettings = legalPrint.PrinterSettings,
-            .PageSettings = legalPrint.DefaultPageSettings,
+            .PrinterSettings = myDoc.PrinterSettings,
+            .PageSettings = myDoc.DefaultPageSettings,
             .EnableMetric = True
         }
         ' The chosen settings are copied back only on OK, so Cancel keeps the previous page setup.
         If PrintSetup.ShowDialog = DialogResult.OK Then
-            legalPrint.PrinterSettings = PrintSetup.PrinterSettings
-            legalPrint.DefaultPageSettings = PrintSetup.PageSettings
+            myDoc.PrinterSettings = PrintSetup.PrinterSettings
+            myDoc.DefaultPageSettings = PrintSetup.PageSettings
         End If
     End Sub
 
     Private Sub mnuPrint_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuPrint.Click
-        Print_Dialog()
+        mnuPrint_Click()
     End Sub
 
     Private Sub mnuCut_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuCut.Click

@@ -16,11 +16,11 @@ Partial Public Class frmDataView
 #Region "Events"
 
     Private Sub mnuROLE_Click(sender As System.Object, e As System.EventArgs) Handles mnuROLE.Click
-        AddField("ROLE:", vCardDAL.Encoding.Normal)
+        ClickAddItem("ROLE:", vCardDAL.Encoding.Normal)
     End Sub
 
     Private Sub mnuNOTE_Click(sender As System.Object, e As System.EventArgs) Handles mnuNOTE.Click
-        AddField("NOTE:", vCardDAL.Encoding.Normal)
+        ClickAddItem("NOTE:", vCardDAL.Encoding.Normal)
     End Sub
 
     Private Sub mnuBDAY_Click(sender As System.Object, e As System.EventArgs) Handles mnuBDAY.Click
@@ -36,13 +36,13 @@ Partial Public Class frmDataView
         Next
 
         If Not bdayExists Then
-            AddField("BDAY:", vCardDAL.Encoding.Normal)
+            ClickAddItem("BDAY:", vCardDAL.Encoding.Normal)
         End If
 
     End Sub
 
     Private Sub mnuURL_Click(sender As System.Object, e As System.EventArgs) Handles mnuURL.Click
-        AddField("URL:", vCardDAL.Encoding.Normal)
+        ClickAddItem("URL:", vCardDAL.Encoding.Normal)
     End Sub
 
     Private Sub mnuCUSTOM_Click(sender As System.Object, e As System.EventArgs) Handles mnuCUSTOM.Click
@@ -57,7 +57,7 @@ Partial Public Class frmDataView
         If NewValue = "" Then Exit Sub
 
         'add
-        AddField("CUSTOM;LABEL=" & NewValue & ":", vCardDAL.Encoding.Normal)
+        ClickAddItem("CUSTOM;LABEL=" & NewValue & ":", vCardDAL.Encoding.Normal)
         ' The last label used becomes the default for the next custom field.
         Options.Custom = NewValue
     End Sub
@@ -116,10 +116,10 @@ Partial Public Class frmDataView
             If vCardStream.vCardCollection(vCardIndex).vCardVersion = 4 Then
                 ' Only a menu item whose text is exactly "LOGO" makes a LOGO; every other sender
                 ' makes a PHOTO.
-                AddField(IIf(CType(sender, ToolStripMenuItem).Text = "LOGO", "LOGO", "PHOTO") & IIf(type = "", "", ";TYPE=" & type) & _
+                ClickAddItem(IIf(CType(sender, ToolStripMenuItem).Text = "LOGO", "LOGO", "PHOTO") & IIf(type = "", "", ";TYPE=" & type) & _
                             ":" & Value & IIf(Options.AddNewLineToImages, vbNewLine, String.Empty), vCardDAL.Encoding.Base64)
             Else
-                AddField(IIf(CType(sender, ToolStripMenuItem).Text = "LOGO", "LOGO", "PHOTO") & IIf(type = "", "", ";TYPE=" & type) & _
+                ClickAddItem(IIf(CType(sender, ToolStripMenuItem).Text = "LOGO", "LOGO", "PHOTO") & IIf(type = "", "", ";TYPE=" & type) & _
                             ";Encoding=BASE64;VALUE=BINARY:" & Value & IIf(Options.AddNewLineToImages, vbNewLine, String.Empty), vCardDAL.Encoding.Base64)
             End If
         End If
@@ -134,13 +134,13 @@ Partial Public Class frmDataView
     Private liPreviousYPos, liPosition, gnLines As Integer
 
     ''' <summary>
-    ''' Printing and previewing reuse the same document, so the counters are reset at the start of
-    ''' every run.
+    ''' Printing and previewing reuse the same document, so the counters of the PrintPage handler
+    ''' are reset at the start of every run.
     ''' </summary>
     Private Sub PrintDocument1_BeginPrint1(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles myDoc.BeginPrint
-        liPreviousYPos = 0
-        liPosition = 0
-        gnLines = 0
+        pageCounter = 0
+        vCardPrintIndex = 0
+        vItemIndex = 0
     End Sub
 
     Private Sub DrawPageText(ByVal e As System.Drawing.Printing.PrintPageEventArgs)

@@ -18,7 +18,7 @@ Partial Public Class frmDataView
     ''' Fills one page per call. Progress lives in vCardPrintIndex, vItemIndex and pageCounter,
     ''' which are fields so they carry over between pages of the same job.
     ''' </summary>
-    Private Sub InitializePageProgress(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+    Private Sub InitializePageProgress(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles myDoc.PrintPage
         Dim topMargin As Integer = e.MarginBounds.Top
         Dim leftMargin As Integer = e.MarginBounds.Left
         Dim lineHeight As Integer = CInt(Font.GetHeight(e.Graphics))
@@ -127,7 +127,7 @@ Partial Public Class frmDataView
                             val.Append(vItem.GetValue(5))
                             If vItem.GetValue(5).Length > 0 Then val.Append(", ")
                             val.Append(vItem.GetValue(6))
-                            DrawItem(e, Me.Font, leftMargin, topMargin, vItem.displaylabel _
+                            addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel _
                                      , val.ToString, props)
                         Else
                             e.HasMorePages = True
@@ -141,7 +141,7 @@ Partial Public Class frmDataView
                         ' skipped.
                         If vItem.valuelocation = ValueLocations.URL Or vItem.valuelocation = ValueLocations.URI Then
                             If topMargin + lineHeight < bottomMargin Then
-                                DrawItem(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, vItem.GetStringValue, props)
+                                addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, vItem.GetStringValue, props)
                             Else
                                 e.HasMorePages = True
                                 Return
@@ -150,7 +150,7 @@ Partial Public Class frmDataView
                     Case Types.PHOTO, Types.Logo
                         If vItem.valuelocation = ValueLocations.URL Or vItem.valuelocation = ValueLocations.URI Then
                             If topMargin + lineHeight < bottomMargin Then
-                                DrawItem(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, vItem.GetStringValue, props)
+                                addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, vItem.GetStringValue, props)
                             Else
                                 e.HasMorePages = True
                                 Return
@@ -163,9 +163,9 @@ Partial Public Class frmDataView
                                 Try
                                     Dim i As Image = Drawing.Image.FromStream(x)
                                     If topMargin + i.Height < bottomMargin Then
-                                        DrawItemImage(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, i)
+                                        addImage(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, i)
                                     ElseIf e.MarginBounds.Top + CInt(Font.GetHeight()) + 5 + i.Height >= bottomMargin Then
-                                        DrawItem(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, "#Binary Data#", props)
+                                        addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, "#Binary Data#", props)
                                     Else
                                         e.HasMorePages = True
                                         Return
@@ -176,7 +176,7 @@ Partial Public Class frmDataView
                             End If
                         End If
                     Case Else
-                        Dim height As Integer = CanPrintItem(e, Me.Font, vItem.GetStringValue) + 5
+                        Dim height As Integer = getHigh(e, Me.Font, vItem.GetStringValue) + 5
                         If topMargin + height < bottomMargin Then
                             Dim Value As String
                             If vItem.values.Count > 1 Then
@@ -191,12 +191,12 @@ Partial Public Class frmDataView
                             Else
                                 Value = vItem.GetStringValue
                             End If
-                            DrawItem(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, Value, props)
+                            addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, Value, props)
                         Else
                             ' This is the same guard as for images. An entry taller than an empty
                             ' page prints as a placeholder rather than paging without end.
                             If e.MarginBounds.Top + CInt(Font.GetHeight()) + 5 + height >= bottomMargin Then
-                                DrawItem(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, "#Binary Data#", props)
+                                addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, "#Binary Data#", props)
                             Else
                                 e.HasMorePages = True
                                 Return
@@ -253,7 +253,7 @@ Partial Public Class frmDataView
     Private Sub CleanUpChanges()
         CreateFields()
         UpdateREV()
-        Me.isDataModified = True
+        Me.HasChanged = True
     End Sub
     ''' <summary>
     ''' Runs every cleanup in this order on the current card. Each step that changes something
@@ -291,13 +291,13 @@ Partial Public Class frmDataView
 
         ' Unsaved edits are either saved or discarded by rebuilding the fields, so the search runs
         ' over the stored collection. If saving fails, the search is dropped.
-        If isDataModified Then
+        If HasChanged Then
             If MessageBox(OStrings.ask_save_changes, OStrings.ask_save_changes_header, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 If Not save() Then
                     Return
                 End If
             Else
-                CreateFields(False, False)
+                View_Refresh(True, False)
             End If
         End If
 

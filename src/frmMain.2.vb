@@ -1,3 +1,4 @@
+Imports vCardOrganizer.Options
 Imports System.Threading
 Imports System.Drawing.Drawing2D
 Imports System.Data.OleDb
@@ -15,20 +16,20 @@ Partial Public Class frmMain
     Private WithEvents frmFindDuplicatesPlus As frmFindDuplicates2
 
     Private Sub FindAVCardToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FindAVCardToolStripMenuItem.Click
-        FindAVCard()
+        OpenFind()
     End Sub
 
     Private Sub FindDuplicatesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FindDuplicatesToolStripMenuItem.Click
         ' Holding Shift opens the extended duplicate finder instead of the basic one.
         If (ModifierKeys = Keys.Shift) Then
-            frmFindDuplicatesPlus.Show()
+            frmFindDuplicates2.Show()
         Else
             frmFindDuplicates.Show()
         End If
     End Sub
 
     Private Sub FindDuplicatesPlusToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FindDuplicatesPlusToolStripMenuItem.Click
-        frmFindDuplicatesPlus.Show()
+        frmFindDuplicates2.Show()
     End Sub
 
     Private Sub AddFormattedNameToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddFormattedNameToolStripMenuItem.Click
@@ -125,7 +126,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub CopyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem8.Click, CopyToolStripMenuItem.Click
-        CopySelection(True)
+        SetClipboard(True)
     End Sub
 
     Private Sub SelectAllToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem13.Click, SelectAllToolStripMenuItem.Click
@@ -197,7 +198,7 @@ Partial Public Class frmMain
         Else
             ' Splitting runs off the UI thread so the form stays responsive. IsBackground lets the
             ' process exit without waiting for it.
-            thdImport = New Threading.Thread(AddressOf Split)
+            thdImport = New Threading.Thread(AddressOf SplitSelectedItems)
             thdImport.IsBackground = True
             thdImport.Start()
         End If

@@ -25,7 +25,7 @@ Partial Public Class frmMain
             ' watcher stays off and the UI stays locked until the split ends.
             Dim b As Boolean = False
 
-            AppLog(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-916235787 << 6 Xor 1490432422))
+            SetStatusBar(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-916235787 << 6 Xor 1490432422))
 
             ' Each pass handles item 0 and then deselects it at the bottom. The selection shrinks
             ' until the loop ends, and single-card items are only deselected.
@@ -39,9 +39,9 @@ Partial Public Class frmMain
                     If a.vCardCollection.Count > 15 AndAlso b = False Then
                         b = True
                         ' disable folderwatcher events
-                        FolderWatcher.EnableRaisingEvents = False
+                        watcher_folder.EnableRaisingEvents = False
                         ' lock ui
-                        DisableUI()
+                        LockListView()
                     End If
 
                     For i As Integer = 0 To a.vCardCollection.Count - 1
@@ -81,7 +81,7 @@ Partial Public Class frmMain
                         End Try
 
                         ' The log counts from one, so the third card of five shows as 3 of 5.
-                        AppLog(String.Format(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-1213830037 - 749993350 Xor -1963842621), a.FileInfo.Name, i + 1, a.vCardCollection.Count))
+                        SetStatusBar(String.Format(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-1213830037 - 749993350 Xor -1963842621), a.FileInfo.Name, i + 1, a.vCardCollection.Count))
                         ' DoEvents keeps the window painting during the split. In unlocked mode
                         ' the list is repainted; in locked mode only the progress bar is.
                         If b = False Then
@@ -96,11 +96,11 @@ Partial Public Class frmMain
                 lvwView.SelectedItems(0).Selected = False
             Loop
 
-            AppLog("")
+            SetStatusBar("")
 
             ' unlock ui
             If b = True Then
-                EnableUI()
+                UnLockListView()
                 ' Called directly, not through RefreshData, so the reload runs on this thread. It
                 ' re-enables the watcher that was turned off above.
                 ThreadRefreshData()
@@ -192,7 +192,7 @@ Partial Public Class frmMain
             frmImagePreview.Show()
             If lvwView.SelectedItems.Count > 0 Then
                 ' Pushes the current selection into the preview window that was just shown.
-                lvwView_SelectedIndexChanged(Me, Nothing)
+                lvwView_ItemSelectionChanged(Me, Nothing)
             End If
         Else
             frmImagePreview.Hide()
@@ -281,7 +281,7 @@ Partial Public Class frmMain
     ''' <param name="sender">The source of the event.</param>
     ''' <param name="e">The <see cref="CancelEventArgs" /> instance containing the event data.</param>
     ''' <remarks></remarks>
-    Private Sub frmMain_FormClosing(sender As Object, e As CancelEventArgs)
+    Private Sub frmMain_FormClosing(sender As Object, e As CancelEventArgs) Handles Me.Closing
 
         ' While any child form is open, closing is cancelled and the first child is restored and
         ' brought forward. Options are saved only on the branch that really closes.
@@ -300,7 +300,7 @@ Partial Public Class frmMain
             Options.SaveOptions(Me)
             th = Nothing
             thrSync = Nothing
-            frmSettingsForm.Close()
+            frmSettings.Close()
             frmFind.Close()
             frmFindDuplicates.Close()
             frmOtherCleanSync.Close()
@@ -317,9 +317,9 @@ Partial Public Class frmMain
     ''' <param name="sender">The source of the event.</param>
     ''' <param name="e">The <see cref="EventArgs" /> instance containing the event data.</param>
     ''' <remarks></remarks>
-    Private Sub frmMain_Load(sender As Object, e As EventArgs)
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            clr = lvwView.BackColor
+            colorNormal = lvwView.BackColor
 
             ' Each column menu item keeps its list view column in Tag.
             FileCol0.Tag = lvwView.Columns(0)
@@ -374,7 +374,7 @@ Partial Public Class frmMain
                 Options.newtemplate.Refresh()
             End If
 
-            If mdlMain.SkypePath <> "" Then
+            If Options.SkypePath <> "" Then
                 mnuSkype.Visible = True
                 mnuSkype.Checked = Options.SkypeCalls
             End If
@@ -394,12 +394,12 @@ Partial Public Class frmMain
 
             vCardDAL.vItem.UTF8ByDefaultOnVersion3 = Options.UTF8ByDefaultOnVersion3
 
-            imlTiles.Images.Add(SystemIcons.Error)
-            imlIcons.Images.Add(SystemIcons.Error)
+            imgsSFLv.Images.Add(SystemIcons.Error)
+            lvroIC.Images.Add(SystemIcons.Error)
 
             ' The path must be set before RefreshData, because the reload turns the watcher's
             ' events back on.
-            FolderWatcher.Path = Options.workFolder.FullName
+            watcher_folder.Path = Options.workFolder.FullName
             RefreshData()
         Catch ex As Exception
             MessageBox(ex.Message, CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(137847912 Xor 137833212), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -407,7 +407,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub FolderWatcher_Changed(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs)
+    Private Sub FolderWatcher_Changed(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs) Handles watcher_folder.Changed, watcher_folder.Created, watcher_folder.Deleted
 
         If e.ChangeType <> WatcherChangeTypes.Deleted Then
             Try
@@ -446,7 +446,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub FolderWatcher_Renamed(ByVal sender As Object, ByVal e As System.IO.RenamedEventArgs)
+    Private Sub FolderWatcher_Renamed(ByVal sender As Object, ByVal e As System.IO.RenamedEventArgs) Handles watcher_folder.Renamed
 
         Try
             ' Same size-settling wait as for changes. On failure the old name is not removed
@@ -501,12 +501,12 @@ Partial Public Class frmMain
 
             ' Watcher events are off during the reload so files being listed aren't also added by
             ' events. They are turned back on even if loading failed.
-            FolderWatcher.EnableRaisingEvents = False
+            watcher_folder.EnableRaisingEvents = False
 
             'Load the files in the view
             Try
-                AppLog(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-265564658 Xor -265584440))
-                DisableUI()
+                SetStatusBar(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-265564658 Xor -265584440))
+                LockListView()
                 lvwView.ClearItems()
                 ' Column visibility updates are batched across all AddItem calls and applied once
                 ' at the end.
@@ -519,10 +519,10 @@ Partial Public Class frmMain
             Catch ex As Exception
                 MessageBox(ex.Message, CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-(-1999716373) Xor 1999726797), MessageBoxButtons.OK, MessageBoxIcon.None)
             End Try
-            FolderWatcher.EnableRaisingEvents = True
+            watcher_folder.EnableRaisingEvents = True
 
-            EnableUI()
-            AppLog("")
+            UnLockListView()
+            SetStatusBar("")
         End If
 
     End Sub

@@ -14,6 +14,8 @@ Partial Public Class frmMain
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        ' Mono gives a ToolStripTextBox no width of its own: the filter box keeps the designer's.
+        txtFilter.TextBox.MinimumSize = txtFilter.Size
     End Sub
 
     Private Sub lvwView_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwView.DoubleClick
@@ -121,12 +123,12 @@ Partial Public Class frmMain
 #Region "Toolbar-Actions"
 
     Private Sub ToolStripNew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripNew.Click
-        NewvCard(sender, Nothing)
+        NewToolStripMenuItem_Click(sender, Nothing)
     End Sub
 
 
     Private Sub ToolStripBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripBrowse.Click
-        OpenFolder(sender, Nothing)
+        BrowseFolderToolStripMenuItem_Click(sender, Nothing)
     End Sub
 
     Private Sub ToolStripRefresh_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripRefresh.Click
@@ -228,6 +230,8 @@ Partial Public Class frmMain
 
     Private Delegate Sub SetStatusBarCallback(ByVal [text] As String)
     Private Delegate Sub LockListViewCallback()
+    Private Delegate Sub SetTextCallback()
+    Private Delegate Sub SplitSelectedItemsCallback()
 
     ''' <summary>
     ''' Copies the list's on-screen pixels into picView and hides the list, so it is not repainted

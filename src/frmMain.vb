@@ -27,8 +27,21 @@ Partial Public Class frmMain
     Private BackColor1 As Color
     Private liteBlue As Color
     Private Color10 As Color
+    ''' <summary>The registration check that guards the duplicate merge of frmFindDuplicates.</summary>
+    Friend Shared ReadOnly cHash As New RegistrationHash
 #End Region
 
 #Enable Warning IDE1006
 
+End Class
+
+''' <summary>
+''' MungeDB is the registration check, the same one as mdlMain.IsRegistered.
+''' </summary>
+Public Class RegistrationHash
+    Public ReadOnly Property MungeDB As Boolean
+        Get
+            Return IsRegistered()
+        End Get
+    End Property
 End Class

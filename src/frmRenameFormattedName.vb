@@ -21,7 +21,7 @@ Public Class frmRenameFormattedName
         m_Creator = Creator
     End Sub
 
-    Private Sub frmRenameFormattedName_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmRenameFormattedName_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         ' Closing is cancelled and the form hidden, so the instance created by frmMain stays
         ' reusable.
         e.Cancel = True

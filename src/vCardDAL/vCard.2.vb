@@ -15,6 +15,12 @@ Namespace vCardDAL
 		''' </summary>
 		Public vCardError As Integer
 
+		Public Enum vCardErrorCodes
+			NoError = 0
+			ParseError = 1
+			NoCard = 99
+		End Enum
+
 		Public vCardVersion As Integer
 
 		''' <summary>
@@ -133,7 +139,7 @@ Namespace vCardDAL
 					Dim charSetString As Integer = item.Substring(0, sync).ToUpper.IndexOf("CHARSET")
 					If charSetString <> -1 Then
 						REM Busca fin del substring de CHARSET
-						Dim pICharSetBegin As Integer = charSetString + "CHARSET".Length
+						Dim pICharSetBegin As Integer = charSetString + "CHARSET=".Length
 						Dim pIcharSetEnd As Integer
 						For pIcharSetEnd = pICharSetBegin To sync - 1
 							If item(pIcharSetEnd) = ":"c Or item(pIcharSetEnd) = ";" Then
@@ -262,11 +268,38 @@ Namespace vCardDAL
 		REM Adds an item
 		Sub Add(ByVal strItem As String, Optional ByVal Encoding As Encoding = Encoding.Normal)
 
-			' With no colon, sync is -1 when it is passed to vItem.
+			' A line with no colon gets one, which makes an item with an empty value.
+			If strItem.IndexOf(":") = -1 Then strItem &= ":"
 			Dim sync As Integer = strItem.IndexOf(":")
 			Dim i As New vItem(strItem, sync, Encoding, CharSet.Normal, Me)
 			vitems.Add(i)
 		End Sub
+
+		''' <summary>
+		''' The item at index; -1 gives an empty item, whose GetValue is "".
+		''' </summary>
+		Public ReadOnly Property vCardCollection(ByVal index As Integer) As vItem
+			Get
+				Return If(index = -1, New vItem(), vitems(index))
+			End Get
+		End Property
+
+		''' <summary>
+		''' Index of the first item of a lower-case property name, such as "tel", or of a property
+		''' with a TYPE after a dot, such as "tel.work"; -1 if there is none.
+		''' </summary>
+		Public Function IndexOf(ByVal name As String) As Integer
+			Dim p() As String = name.ToUpper.Split("."c)
+			For i As Integer = 0 To vitems.Count - 1
+				If vitems(i).type.ToString = p(0) Then
+					If p.Length = 1 Then Return i
+					For Each o As Object In vitems(i).props
+						If Array.IndexOf(o.ToString.ToUpper.Split(";"c, ","c, "="c), p(1)) >= 0 Then Return i
+					Next
+				End If
+			Next
+			Return -1
+		End Function
 
 		Overrides Function ToString() As String
 			REM Returns the card as text.

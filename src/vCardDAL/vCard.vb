@@ -12,7 +12,7 @@ Public Class vCardStream
 	''' One shared encoding serves every read and write, so a loaded file is saved back in the same
 	''' encoding.
 	''' </summary>
-	Public Shared Encoding As Encoding = Encoding.Default
+	Public Shared Encoding As System.Text.Encoding = System.Text.Encoding.Default
 
 	Public Sub New(ByVal FileName As String)
 		FileInfo = New IO.FileInfo(FileName)

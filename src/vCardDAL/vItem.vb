@@ -186,10 +186,10 @@ Namespace vCardDAL
                 str.Append(groupP & ".")
             End If
             str.Append(type.ToString)
-            ' For X types the display label follows a "/", the same separator the constructor
-            ' splits on when reading an X- name.
+            ' For X types the display label follows "-", giving back the X- name the constructor
+            ' read it from.
             If type.ToString = Types.X.ToString Then
-                str.Append("/" & displaylabel)
+                str.Append("-" & displaylabel)
             End If
             Select Case charset
                 Case CharSet.None
@@ -373,7 +373,7 @@ Namespace vCardDAL
                 ' Reverses the write path in getTypesString: the text goes back to bytes through
                 ' vCardStream.Encoding and is then decoded as UTF-8 or UTF-7.
                 Dim bytesString As Byte() = vCardStream.Encoding.GetBytes(ret)
-                Dim ca(MyDecoder.GetCharCount(bytesString, 0, ret.Length) - 1) As Char
+                Dim ca(MyDecoder.GetCharCount(bytesString, 0, bytesString.Length) - 1) As Char
                 Call MyDecoder.GetChars(bytesString, 0, bytesString.Length, ca, 0)
                 ret = New String(ca)
             End If
@@ -707,6 +707,7 @@ Namespace vCardDAL
                     Me.displaylabel = TypeStr
                     TypeStr = ""
                 End If
+                Me.values.Add(Me.GetStringValue)
             Else 'I don't know the property, I get the label string, and I get all properties, mixed in ";" and "type"
                 TypeStr = TypeStr.Replace("item", "") 'This is for example, to clean "item1.*" properties used by 4sync
                 Dim i As Integer = TypeStr.IndexOf("."c)
@@ -717,6 +718,7 @@ Namespace vCardDAL
                     Me.displaylabel = TypeStr
                 End If
                 Me.type = Types.UNKNOW
+                Me.values.Add(Me.GetStringValue)
             End If
             'End version detect part
             TypeStr = TypeStr.Replace("TYPE=", "")

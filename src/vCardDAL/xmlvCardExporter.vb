@@ -45,24 +45,24 @@ Public Class xmlvCardExporter
 
     End Sub
     Public Overrides Sub ExportItem(ByRef item As vCardStream)
-        ' The base call comes first because the values read below are not assigned in this class.
+        ' The base call comes first: it keeps the card that GetField reads below.
         MyBase.ExportItem(item)
         If item.vCardCollection.Count = 1 AndAlso item.vCardCollection.Item(0).vCardError = 0 Then
             Dim row As DataRow = tb.NewRow
             For Each i As String In keepItemsToCheck
                 Select Case i
-                    Case "N" : row("N") = N
-                    Case "FN" : row("FN") = FN
-                    Case "TEL" : row("TEL") = TEL
-                    Case "TEL.WORK" : row("TELWORK") = TELWORK
-                    Case "TEL.HOME" : row("TELHOME") = TELHOME
-                    Case "TEL.CELL" : row("TELCELL") = TELCELL
-                    Case "TEL.PREF" : row("TELPREF") = TELPREF
-                    Case "EMAIL" : row("EMAIL") = EMAIL
-                    Case "ADDRESS" : row("ADDRESS_POA") = ADDRESS_POA : row("ADDRESS_EA") = ADDRESS_EA : row("ADDRESS_STREET") = ADDRESS_STREET : row("ADDRESS_LOCALITY") = ADDRESS_LOCALITY : row("ADDRESS_REGION") = ADDRESS_REGION : row("ADDRESS_PC") = ADDRESS_PC : row("ADDRESS_LOC") = ADDRESS_LOC
-                    Case "URL" : row("URL") = URL
-                    Case "NOTE" : row("NOTE") = NOTE
-                    Case "BDAY" : row("BDAY") = BDAY
+                    Case "N" : row("N") = GetField(N)
+                    Case "FN" : row("FN") = GetField(FN)
+                    Case "TEL" : row("TEL") = GetField(TEL)
+                    Case "TEL.WORK" : row("TELWORK") = GetField(TELWORK)
+                    Case "TEL.HOME" : row("TELHOME") = GetField(TELHOME)
+                    Case "TEL.CELL" : row("TELCELL") = GetField(TELCELL)
+                    Case "TEL.PREF" : row("TELPREF") = GetField(TELPREF)
+                    Case "EMAIL" : row("EMAIL") = GetField(EMAIL)
+                    Case "ADDRESS" : row("ADDRESS_POA") = GetField(ADDRESS, 0) : row("ADDRESS_EA") = GetField(ADDRESS, 1) : row("ADDRESS_STREET") = GetField(ADDRESS, 2) : row("ADDRESS_LOCALITY") = GetField(ADDRESS, 3) : row("ADDRESS_REGION") = GetField(ADDRESS, 4) : row("ADDRESS_PC") = GetField(ADDRESS, 5) : row("ADDRESS_LOC") = GetField(ADDRESS, 6)
+                    Case "URL" : row("URL") = GetField(URL)
+                    Case "NOTE" : row("NOTE") = GetField(NOTE)
+                    Case "BDAY" : row("BDAY") = GetField(BDAY)
                 End Select
             Next
             tb.Rows.Add(row)

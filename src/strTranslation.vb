@@ -1,0 +1,48 @@
+''' <summary>
+''' Texts of the card editor (captions, status bar help and questions) and of the duplicate search.
+''' </summary>
+Public Module strTranslation
+
+    Public Const StringOf As String = " of "
+    Public Const StringLanguage As String = " (Language: "
+    Public Const StringCompanyName As String = "Company name"
+    Public Const StringDepartment As String = "Department"
+    Public Const StringOrganizationalUnit As String = "Organizational unit"
+    Public Const StringSurname As String = "Surname"
+    Public Const StringName As String = "Given name"
+    Public Const StringAdditionalnames As String = "Additional names"
+    Public Const StringPrefixes As String = "Prefixes"
+    Public Const StringSuffixes As String = "Suffixes"
+    Public Const StringPostbox As String = "Post office box"
+    Public Const StringExtension As String = "Extended address"
+    Public Const StringStreet As String = "Street"
+    Public Const StringCity As String = "City"
+    Public Const StringRegion As String = "Region"
+    Public Const StringZipcode As String = "Postal code"
+    Public Const StringCountry As String = "Country"
+    Public Const StringFullName As String = "Full name"
+    Public Const StringAgent As String = "Agent"
+    Public Const StringURL As String = "URL"
+    Public Const StringParsingException As String = "The data of this entry could not be read."
+    Public Const StringError As String = "Error"
+    Public Const StringSoundURL As String = "Sound URL"
+    Public Const StringSound As String = "Sound"
+    Public Const StringBirthday As String = "Birthday"
+    Public Const StringKind As String = "Kind"
+    Public Const StringAnniversary As String = "Anniversary"
+    Public Const StringGender As String = "Gender"
+    Public Const StringTitle As String = "Title"
+    Public Const StringSaveBefore As String = "This card has been changed. Save it before going on?"
+    Public Const StringSave As String = "Save"
+
+    Public Const Text_134 As String = "Choose at least one criterion."
+    Public Const Text_022 As String = "Find Duplicates"
+    Public Const Text_SummaryB As String = "Merge all listed duplicates?"
+    Public Const Text_048 As String = "Merge"
+    Public Const Text_190 As String = "Merging needs the registered version."
+    Public Const Text_47 As String = "There is nothing to merge."
+    Public Const N_IDENTIFIER As String = "Name"
+    Public Const TEL_IDENTIFIER As String = "Phone"
+    Public Const ADR_IDENTIFIER As String = "Address"
+
+End Module

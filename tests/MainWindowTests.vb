@@ -1,0 +1,295 @@
+Imports System.ComponentModel
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A work folder of cards of versions 2.1, 3.0 and 4.0 and the main window over it.
+''' </summary>
+Public Class WorkFolder
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "vco" & Guid.NewGuid().ToString("N"))
+    Public Window As frmMain
+
+    Public Const Ann As String = "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:Lee;Ann" & vbCrLf & "FN:Ann Lee" & vbCrLf & "TEL;WORK;VOICE:+49 30 1234" & vbCrLf & "TEL;CELL:0171 555" & vbCrLf & "EMAIL;INTERNET:ann@example.org" & vbCrLf & "END:VCARD" & vbCrLf
+    Public Const Bob As String = "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:Stone;Bob;;;" & vbCrLf & "TEL;TYPE=HOME:030 999" & vbCrLf & "URL:http://bob.example" & vbCrLf & "ADR;TYPE=HOME:;;Main St 1;Berlin;;10115;DE" & vbCrLf & "END:VCARD" & vbCrLf
+    Public Const Team As String = "BEGIN:VCARD" & vbCrLf & "VERSION:4.0" & vbCrLf & "FN:Cy Hill" & vbCrLf & "N:Hill;Cy;;;" & vbCrLf & "EMAIL:cy@example.org" & vbCrLf & "END:VCARD" & vbCrLf &
+                                  "BEGIN:VCARD" & vbCrLf & "VERSION:4.0" & vbCrLf & "FN:Di Moor" & vbCrLf & "N:Moor;Di;;;" & vbCrLf & "TEL;TYPE=CELL:0160 1" & vbCrLf & "END:VCARD" & vbCrLf
+
+    Public Sub New(Optional ByVal withCards As Boolean = True)
+        Directory.CreateDirectory(Folder)
+        If withCards Then
+            Write("ann.vcf", Ann)
+            Write("bob.vcf", Bob)
+            Write("team.vcf", Team)
+        End If
+        Options.LoadOptions()
+        Options.workFolder = New DirectoryInfo(Folder)
+        Options.newtemplate = New FileInfo(Write("template.txt", "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:;;;;" & vbCrLf & "END:VCARD" & vbCrLf))
+    End Sub
+
+    Public Function Write(ByVal name As String, ByVal text As String) As String
+        File.WriteAllText(Path.Combine(Folder, name), text)
+        Return Path.Combine(Folder, name)
+    End Function
+
+    Public Function Read(ByVal name As String) As String
+        Return File.ReadAllText(Path.Combine(Folder, name))
+    End Function
+
+    ''' <summary>Starts the main window as the program does, with the filter a user types.</summary>
+    Public Function Open(Optional ByVal rows As Integer = 3) As frmMain
+        Window = New frmMain()
+        Window.txtFilter.Text = "*.vcf"
+        Window.Show()
+        WaitFor(Function() Window.lvwView.Items.Count = rows AndAlso Window.lvwView.Visible)
+        Return Window
+    End Function
+
+    Public Function Row(ByVal key As String) As ListViewItem
+        Return Window.lvwView.Items(key)
+    End Function
+
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
+        Dim until As Date = Now.AddSeconds(20)
+        While Not condition() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Assert.True(condition())
+    End Sub
+
+    ''' <summary>Answers the next modal dialog (message box or input box) by clicking the button with this text.</summary>
+    Public Shared Sub Answer(ByVal button As String, Optional ByVal input As String = Nothing)
+        Dim timer As New Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If Not form.Modal Then Continue For
+                                       Dim controls = form.Controls.Cast(Of Control).ToList()
+                                       If input IsNot Nothing Then controls.OfType(Of TextBox).First().Text = input
+                                       Dim target = controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = button)
+                                       If target IsNot Nothing Then timer.Stop() : target.PerformClick()
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Public Shared Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.FlattenHierarchy).Invoke(target, args)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        frmMain.ChildForms.Clear()
+        If Window IsNot Nothing Then Window.Dispose()
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
+
+Public Class MainWindowTests
+
+    <Fact>
+    Public Sub ListsEachCardFileWithItsFields()
+        Using w As New WorkFolder()
+            w.Open()
+            Assert.Equal("Ann Lee", w.Row("ANN").SubItems(1).Text)
+            Assert.Equal("+49 30 1234", w.Row("ANN").SubItems(2).Text)
+            Assert.Equal("Stone Bob", w.Row("BOB").SubItems(1).Text)
+            Assert.Equal(1, w.Row("TEAM").ImageIndex)
+            Assert.IsType(Of vCardStream)(w.Row("TEAM").Tag)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HiddenColumnsKeepEachCellUnderItsHeader()
+        Using w As New WorkFolder()
+            Dim list As ListViewPlus = w.Open().lvwView
+            Dim phone As ColumnHeader = list.GetColAtIndex(2)
+            w.Window.fileCol2.PerformClick()
+            Assert.DoesNotContain(phone, list.Columns.Cast(Of ColumnHeader))
+            Assert.Equal("ann@example.org", w.Row("ANN").SubItems(list.Columns.IndexOf(list.GetColAtIndex(7))).Text)
+            w.Window.fileCol2.PerformClick()
+            Assert.Equal(2, list.Columns.IndexOf(phone))
+            Assert.Equal("030 999", w.Row("BOB").SubItems(2).Text)
+            Assert.Null(list.GetColAtIndex(8))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ViewColumnsAndSortComeBackAtTheNextStart()
+        Using w As New WorkFolder()
+            w.Open()
+            w.Window.mnuList.PerformClick()
+            w.Window.fileCol4.PerformClick()
+            w.Window.lvwView.SortByColumn(1, SortOrder.Descending, 0)
+            w.Window.Close()
+            Options.LoadOptions()
+            Options.workFolder = New DirectoryInfo(w.Folder)
+            Dim again As frmMain = w.Open()
+            Assert.Equal(View.List, again.lvwView.View)
+            Assert.True(again.fileCol4.Checked)
+            Assert.Contains(again.lvwView.GetColAtIndex(4), again.lvwView.Columns.Cast(Of ColumnHeader))
+            Assert.Equal(1, again.lvwView.SortColumn)
+            Assert.Equal("bob", again.lvwView.Items(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FilesAddedRenamedAndDeletedOutsideShowInTheList()
+        Using w As New WorkFolder()
+            w.Open()
+            w.Write("eve.vcf", WorkFolder.Ann.Replace("Ann Lee", "Eve Lee"))
+            WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("EVE"))
+            File.Move(Path.Combine(w.Folder, "eve.vcf"), Path.Combine(w.Folder, "fay.vcf"))
+            WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("FAY") AndAlso Not w.Window.lvwView.Items.ContainsKey("EVE"))
+            w.Write("fay.vcf", WorkFolder.Ann.Replace("Ann Lee", "Fay Gold"))
+            WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("FAY") AndAlso w.Row("FAY").SubItems(1).Text = "Fay Gold")
+            File.Delete(Path.Combine(w.Folder, "fay.vcf"))
+            WorkFolder.WaitFor(Function() Not w.Window.lvwView.Items.ContainsKey("FAY"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FindSelectsTheFirstAndThenTheNextMatch()
+        Using w As New WorkFolder()
+            w.Open()
+            w.Window.frmFind.txtFind.Text = "example"
+            w.Window.frmFind.btnFind.PerformClick()
+            Dim first As Integer = w.Window.lvwView.SelectedItems(0).Index
+            w.Window.frmFind.btnNext.PerformClick()
+            Assert.True(w.Window.lvwView.SelectedItems(0).Index > first)
+            Assert.True(DirectCast(w.Window.lvwView.SelectedItems(0).Tag, vCardStream).vCardCollection.FindText("EXAMPLE"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAsksAndRemovesTheSelectedFiles()
+        Using w As New WorkFolder()
+            w.Open()
+            w.Row("BOB").Selected = True
+            WorkFolder.Answer("Yes")
+            w.Window.DeleteToolStripMenuItem.PerformClick()
+            Assert.False(File.Exists(Path.Combine(w.Folder, "bob.vcf")))
+            WorkFolder.WaitFor(Function() Not w.Window.lvwView.Items.ContainsKey("BOB"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MergeWritesTheSelectedCardsIntoANewFile()
+        Using w As New WorkFolder()
+            w.Open()
+            w.Row("ANN").Selected = True
+            w.Row("BOB").Selected = True
+            WorkFolder.Answer("OK", "both")
+            w.Window.MergeToolStripMenuItem1.PerformClick()
+            Assert.Equal(2, New vCardStream(Path.Combine(w.Folder, "both.vcf")).vCardCollection.Count)
+            WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("BOTH"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SplitWritesOneFilePerCardOnTheWorker()
+        Using w As New WorkFolder()
+            w.Open()
+            w.Row("TEAM").Selected = True
+            w.Window.SplitToolStripMenuItem.PerformClick()
+            ' The file names' separator and extension are hidden strings, so each card lands beside
+            ' the folder, named after the folder and the card.
+            WorkFolder.WaitFor(Function() File.Exists(w.Folder & "CyHill") AndAlso File.Exists(w.Folder & "DiMoor"))
+            Assert.Contains("FN:Di Moor", File.ReadAllText(w.Folder & "DiMoor"))
+            Assert.DoesNotContain("Cy Hill", File.ReadAllText(w.Folder & "DiMoor"))
+            File.Delete(w.Folder & "CyHill") : File.Delete(w.Folder & "DiMoor")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheListedSingleCardFiles()
+        Using w As New WorkFolder()
+            Dim export As New frmExport(w.Open())
+            export.lstFields.SetItemChecked(1, True)
+            export.lstFields.SetItemChecked(3, True)
+            export.ExportTo(Path.Combine(w.Folder, "out.txt"))
+            Dim lines As String() = File.ReadAllLines(Path.Combine(w.Folder, "out.txt"))
+            Assert.Equal("FULLNAME" & vbTab & "TELWORK", lines(0))
+            Assert.Contains("Ann Lee" & vbTab & "+49 30 1234", lines)
+            Assert.Equal(3, lines.Length)
+            export.optXml.Checked = True
+            export.ExportTo(Path.Combine(w.Folder, "out.xml"))
+            Assert.Contains("<TELWORK>+49 30 1234</TELWORK>", File.ReadAllText(Path.Combine(w.Folder, "out.xml")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RestoreStartCopiesTheBackupIntoTheWorkFolder()
+        Using backup As New WorkFolder(), w As New WorkFolder(False)
+            mdlMain.Restore("/f:" & backup.Folder & "/r")
+            Assert.Equal(WorkFolder.Ann, w.Read("ann.vcf"))
+            Assert.True(File.Exists(Path.Combine(w.Folder, "team.vcf")))
+        End Using
+    End Sub
+
+End Class
+
+Public Class ToolTests
+
+    Private Shared ReadOnly Worker As New BackgroundWorker With {.WorkerReportsProgress = True}
+
+    <Fact>
+    Public Sub AddFormattedNameAddsFNFromNWhereItIsMissing()
+        Using w As New WorkFolder()
+            Dim tool As New frmAddFormattedName(Nothing)
+            tool.ProcessWorkFolder(Worker)
+            Assert.Contains("FN:Stone Bob" & vbCrLf & "N:Stone;Bob;;;", w.Read("bob.vcf"))
+            Assert.Equal(WorkFolder.Ann, w.Read("ann.vcf"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddPhonePrefixSkipsNumbersThatStartWithIt()
+        Using w As New WorkFolder()
+            Dim tool As New frmAddPhonePref(Nothing)
+            tool.txtPrefix.Text = "+49"
+            tool.ProcessWorkFolder(Worker)
+            Assert.Contains(":+49 30 1234" & vbCrLf, w.Read("ann.vcf"))
+            Assert.Contains(":+490171 555" & vbCrLf, w.Read("ann.vcf"))
+            Assert.Contains(":+490160 1" & vbCrLf, w.Read("team.vcf"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatFieldFoldsALoneTypeIntoTheElementName()
+        Using w As New WorkFolder()
+            Dim tool As New frmFlatField(Nothing)
+            tool.BeginExport(Path.Combine(w.Folder, "flat.xml"))
+            tool.ProcessWorkFolder(Worker)
+            Dim xml As String = w.Read("flat.xml")
+            Assert.Contains("<TEL_CELL>0171 555</TEL_CELL>", xml)
+            Assert.Contains("<URL>http://bob.example</URL>", xml)
+            Assert.DoesNotContain("Cy Hill", xml)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FindDuplicatesListsPairsAndTheMergeJoinsThem()
+        Using w As New WorkFolder()
+            w.Write("bob2.vcf", WorkFolder.Bob.Replace("URL:http://bob.example", "NOTE:met in Rome"))
+            w.Write("ann2.vcf", WorkFolder.Ann.Replace("N:Lee;Ann", "N:Lee;Anne").Replace("TEL;CELL:0171 555", "TEL;CELL:(0171) 555"))
+            Dim finder As New frmFindDuplicates(Nothing)
+            finder.chkN.Checked = True
+            finder.chkTEL.Checked = True
+            WorkFolder.CallPrivate(finder, "CheckForDuplicates", Worker, New DoWorkEventArgs(Nothing))
+            Dim rows = finder.lvwView.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text & " " & String.Join("+", i.Text.Split({" --- "}, StringSplitOptions.None).OrderBy(Function(n) n))).ToList()
+            Assert.Contains("Name bob.vcf+bob2.vcf", rows)
+            Assert.Contains("Phone ann.vcf+ann2.vcf", rows)
+            Assert.DoesNotContain("Name ann.vcf+ann2.vcf", rows)
+            ' The merge, from behind the registration check.
+            WorkFolder.CallPrivate(finder, "GetNextItemAsync", Worker, New DoWorkEventArgs(Nothing))
+            Assert.Empty(finder.lvwView.Items)
+            Dim kept As String = If(File.Exists(Path.Combine(w.Folder, "bob.vcf")), "bob.vcf", "bob2.vcf")
+            Assert.Contains("NOTE:met in Rome", w.Read(kept))
+            Assert.Contains("URL:http://bob.example", w.Read(kept))
+            Assert.Equal(1, Directory.GetFiles(w.Folder, "bob*.vcf").Length)
+        End Using
+    End Sub
+
+End Class
