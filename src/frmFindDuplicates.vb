@@ -253,7 +253,7 @@ Public Class frmFindDuplicates
     Private Sub CheckForDuplicates(ByVal aobjBackgroundWorker As BackgroundWorker, ByVal e As DoWorkEventArgs)
 
         Dim _DirInfo As New IO.DirectoryInfo(workFolder.FullName)
-        Dim files() As IO.FileInfo = _DirInfo.GetFiles("*.vCf")
+        Dim files() As IO.FileInfo = _DirInfo.GetFiles("*.vcf")
 
         ' VB arrays are declared by upper bound, so there is one spare slot at the end that the
         ' loops never reach.

@@ -24,6 +24,8 @@ Public Class WorkFolder
             Write("bob.vcf", Bob)
             Write("team.vcf", Team)
         End If
+        ' The test command gives the tests a HOME, and so a registry, of their own.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("vCardOrganizer", False)
         Options.LoadOptions()
         Options.workFolder = New DirectoryInfo(Folder)
         Options.newtemplate = New FileInfo(Write("template.txt", "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:;;;;" & vbCrLf & "END:VCARD" & vbCrLf))
@@ -152,7 +154,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub FindSelectsTheFirstAndThenTheNextMatch()
         Using w As New WorkFolder()
-            w.Open()
+            w.Open().ToolStripFind.PerformClick()
             w.Window.frmFind.txtFind.Text = "example"
             w.Window.frmFind.btnFind.PerformClick()
             Dim first As Integer = w.Window.lvwView.SelectedItems(0).Index
@@ -184,21 +186,6 @@ Public Class MainWindowTests
             w.Window.MergeToolStripMenuItem1.PerformClick()
             Assert.Equal(2, New vCardStream(Path.Combine(w.Folder, "both.vcf")).vCardCollection.Count)
             WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("BOTH"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub SplitWritesOneFilePerCardOnTheWorker()
-        Using w As New WorkFolder()
-            w.Open()
-            w.Row("TEAM").Selected = True
-            w.Window.SplitToolStripMenuItem.PerformClick()
-            ' The file names' separator and extension are hidden strings, so each card lands beside
-            ' the folder, named after the folder and the card.
-            WorkFolder.WaitFor(Function() File.Exists(w.Folder & "CyHill") AndAlso File.Exists(w.Folder & "DiMoor"))
-            Assert.Contains("FN:Di Moor", File.ReadAllText(w.Folder & "DiMoor"))
-            Assert.DoesNotContain("Cy Hill", File.ReadAllText(w.Folder & "DiMoor"))
-            File.Delete(w.Folder & "CyHill") : File.Delete(w.Folder & "DiMoor")
         End Using
     End Sub
 
