@@ -115,15 +115,15 @@ Public Class ListViewPlus
         OnUIThread(Sub() Items.Clear())
     End Sub
 
+    ''' <summary>
+    ''' Rows added until EndUpdateColumnVisible are sorted once, at the end.
+    ''' </summary>
     Public Sub BeginUpdateColumnVisible()
-        OnUIThread(Sub() BeginUpdate())
+        OnUIThread(Sub() ListViewItemSorter = Nothing)
     End Sub
 
     Public Sub EndUpdateColumnVisible()
-        OnUIThread(Sub()
-                       EndUpdate()
-                       If SortColumn > -1 Then SortByColumn(SortColumn, SortOrder, 0)
-                   End Sub)
+        OnUIThread(Sub() If SortColumn > -1 Then SortByColumn(SortColumn, SortOrder, 0))
     End Sub
 
     Private Sub RefillRows()

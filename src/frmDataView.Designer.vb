@@ -259,8 +259,8 @@ Partial Public Class frmDataView
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.ToolStripTextSearch.Name = "ToolStripTextSearch"
         Me.ToolStripTextSearch.Size = New System.Drawing.Size(120, 25)
-        ' Mono gives a ToolStripTextBox no width of its own.
-        Me.ToolStripTextSearch.TextBox.MinimumSize = Me.ToolStripTextSearch.Size
+        ' Mono lays a ToolStripTextBox out with no width.
+        Me.ToolStripTextSearch.TextBox.MinimumSize = New System.Drawing.Size(120, 0)
         Me.ToolStripButtonSearch.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.ToolStripButtonSearch.Image = My.Resources.Resources.zoom
         Me.ToolStripButtonSearch.Name = "ToolStripButtonSearch"

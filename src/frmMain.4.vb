@@ -14,8 +14,8 @@ Partial Public Class frmMain
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        ' Mono gives a ToolStripTextBox no width of its own: the filter box keeps the designer's.
-        txtFilter.TextBox.MinimumSize = txtFilter.Size
+        ' Mono lays a ToolStripTextBox out with no width: the filter box gets the designer's width.
+        txtFilter.TextBox.MinimumSize = New Size(116, 0)
     End Sub
 
     Private Sub lvwView_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwView.DoubleClick
