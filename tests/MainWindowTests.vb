@@ -190,6 +190,23 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub NewContactIsSavedUnderTheNameGivenAndKeepsTheWindowOpen()
+        Using w As New WorkFolder()
+            w.Open().NewToolStripMenuItem.PerformClick()
+            Dim editor As frmDataView = DirectCast(frmMain.ChildForms(0), frmDataView)
+            Assert.Equal(GetStrValue("MsgNewFile"), editor.Text)
+            WorkFolder.Answer("OK", "carl")
+            Assert.True(editor.save())
+            Assert.Contains("N:;;;;", w.Read("carl.vcf"))
+            WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("CARL"))
+            ' Exit with an editor open warns and keeps the main window.
+            WorkFolder.Answer("OK")
+            w.Window.Close()
+            Assert.False(w.Window.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportWritesTheListedSingleCardFiles()
         Using w As New WorkFolder()
             Dim export As New frmExport(w.Open())
