@@ -11,6 +11,7 @@ Public Class WorkFolder
 
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "vco" & Guid.NewGuid().ToString("N"))
     Public Window As frmMain
+    Private ReadOnly Windows As New List(Of frmMain)
 
     Public Const Ann As String = "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:Lee;Ann" & vbCrLf & "FN:Ann Lee" & vbCrLf & "TEL;WORK;VOICE:+49 30 1234" & vbCrLf & "TEL;CELL:0171 555" & vbCrLf & "EMAIL;INTERNET:ann@example.org" & vbCrLf & "END:VCARD" & vbCrLf
     Public Const Bob As String = "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:Stone;Bob;;;" & vbCrLf & "TEL;TYPE=HOME:030 999" & vbCrLf & "URL:http://bob.example" & vbCrLf & "ADR;TYPE=HOME:;;Main St 1;Berlin;;10115;DE" & vbCrLf & "END:VCARD" & vbCrLf
@@ -43,6 +44,7 @@ Public Class WorkFolder
     ''' <summary>Starts the main window as the program does, with the filter a user types.</summary>
     Public Function Open(Optional ByVal rows As Integer = 3) As frmMain
         Window = New frmMain()
+        Windows.Add(Window)
         Window.txtFilter.Text = "*.vcf"
         Window.Show()
         WaitFor(Function() Window.lvwView.Items.Count = rows AndAlso Window.lvwView.Visible)
@@ -83,7 +85,11 @@ Public Class WorkFolder
 
     Public Sub Dispose() Implements IDisposable.Dispose
         frmMain.ChildForms.Clear()
-        If Window IsNot Nothing Then Window.Dispose()
+        ' A closed window's folder watcher would go on reporting to it.
+        For Each window As frmMain In Windows
+            window.watcher_folder.EnableRaisingEvents = False
+            window.Dispose()
+        Next
         Directory.Delete(Folder, True)
     End Sub
 End Class
