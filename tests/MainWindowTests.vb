@@ -129,7 +129,10 @@ Public Class MainWindowTests
             w.Open()
             w.Window.mnuList.PerformClick()
             w.Window.fileCol4.PerformClick()
-            w.Window.lvwView.SortByColumn(1, SortOrder.Descending, 0)
+            ' Two clicks on the second header: ascending, then descending.
+            WorkFolder.CallPrivate(w.Window.lvwView, "OnColumnClick", New ColumnClickEventArgs(1))
+            Assert.Equal("ann", w.Window.lvwView.Items(0).Text)
+            WorkFolder.CallPrivate(w.Window.lvwView, "OnColumnClick", New ColumnClickEventArgs(1))
             w.Window.Close()
             Options.LoadOptions()
             Options.workFolder = New DirectoryInfo(w.Folder)
