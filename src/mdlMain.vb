@@ -54,11 +54,12 @@ Public Module mdlMain
     End Function
 
     ''' <summary>
-    ''' Opens a document, folder or link with the desktop's opener.
+    ''' Opens a document, folder or link with the program that the desktop gives it, as Browse Folder
+    ''' does, through Explorer.
     ''' </summary>
     Public Sub ProcessStart(ByVal target As String)
         Try
-            Process.Start(target)
+            Process.Start("EXPLORER", """" & target & """")
         Catch ex As Exception
             MessageBox(ex.Message, target, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -216,6 +216,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub SoundLinkHandsTheSoundFileToExplorer()
+        Using w As New WorkFolder()
+            Dim log As String = Path.Combine(w.Folder, "open.log")
+            Environment.SetEnvironmentVariable("VCO_OPEN_LOG", log)
+            Dim card As String = w.Write("snd.vcf", "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:Snd;Sam" & vbCrLf & "SOUND;ENCODING=BASE64,TYPE=MP3:SUQz" & vbCrLf & vbCrLf & "END:VCARD" & vbCrLf)
+            Dim view As frmDataView = CreatefrmCardView(New vCardStream(card), 0)
+            WorkFolder.CallPrivate(view, "Link_LinkClicked", view.pnlClient.Controls.OfType(Of LinkLabel).Single(), Nothing)
+            WorkFolder.WaitFor(Function() File.Exists(log))
+            Assert.Matches("EXPLORER .*\.mp3", File.ReadAllText(log))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportWritesTheListedSingleCardFiles()
         Using w As New WorkFolder()
             Dim export As New frmExport(w.Open())
