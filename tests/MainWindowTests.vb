@@ -229,6 +229,40 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub SettingsRefuseAMissingFolderAndMoveTheListToAnother()
+        Using other As New WorkFolder(False), w As New WorkFolder()
+            Dim settings As frmSettings = DirectCast(GetType(frmMain).GetField("frmSettings", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(w.Open()), frmSettings)
+            settings.txtWorkingFolder.Text = other.Folder & "x"
+            WorkFolder.Answer("OK")
+            WorkFolder.CallPrivate(settings, "btnOk_Click", Nothing, Nothing)
+            Assert.Equal(w.Folder, Options.workFolder.FullName)
+            settings.txtWorkingFolder.Text = other.Folder
+            WorkFolder.CallPrivate(settings, "btnOk_Click", Nothing, Nothing)
+            Assert.Equal(other.Folder, w.Window.watcher_folder.Path)
+            WorkFolder.WaitFor(Function() w.Window.lvwView.Items.Count = 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImagePreviewShowsTheSelectedCardsPhotoAtTheChosenZoom()
+        Using w As New WorkFolder(), png As New MemoryStream()
+            Using picture As New Drawing.Bitmap(40, 20)
+                picture.Save(png, Drawing.Imaging.ImageFormat.Png)
+            End Using
+            w.Write("pic.vcf", "BEGIN:VCARD" & vbCrLf & "VERSION:2.1" & vbCrLf & "N:Pic;Pat" & vbCrLf & "PHOTO;ENCODING=BASE64,TYPE=PNG:" & Convert.ToBase64String(png.ToArray()) & vbCrLf & vbCrLf & "END:VCARD" & vbCrLf)
+            w.Open(4).zoom50.PerformClick()
+            w.Window.mnuImagePreview.PerformClick()
+            w.Row("PIC").Selected = True
+            WorkFolder.WaitFor(Function() w.Window.frmImagePreview.picImage.Image IsNot Nothing)
+            Assert.Equal(New Drawing.Size(20, 10), w.Window.frmImagePreview.picImage.Image.Size)
+            w.Row("PIC").Selected = False
+            w.Row("ANN").Selected = True
+            Assert.Null(w.Window.frmImagePreview.picImage.Image)
+            w.Window.frmImagePreview.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportWritesTheListedSingleCardFiles()
         Using w As New WorkFolder()
             Dim export As New frmExport(w.Open())
