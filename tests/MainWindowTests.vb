@@ -88,6 +88,13 @@ Public Class WorkFolder
         ' A closed window's folder watcher would go on reporting to it.
         For Each window As frmMain In Windows
             window.watcher_folder.EnableRaisingEvents = False
+        Next
+        ' Events already on their way are delivered before the windows go.
+        Dim until As Date = Now.AddMilliseconds(300)
+        While Now < until
+            Application.DoEvents()
+        End While
+        For Each window As frmMain In Windows
             window.Dispose()
         Next
         Directory.Delete(Folder, True)
