@@ -385,6 +385,7 @@ Partial Class frmMain
         Me.mnuSkype.Name = "mnuSkype"
         Me.mnuSkype.Size = New System.Drawing.Size(154, 22)
         Me.mnuSkype.Text = "Show Skype"
+        Me.mnuSkype.Visible = False
         '
         'ToolStripMenuItem16
         '

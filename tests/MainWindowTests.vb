@@ -55,13 +55,13 @@ Public Class WorkFolder
         Return Window.lvwView.Items(key)
     End Function
 
-    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean))
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), <Runtime.CompilerServices.CallerLineNumber> Optional ByVal line As Integer = 0)
         Dim until As Date = Now.AddSeconds(20)
         While Not condition() AndAlso Now < until
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
-        Assert.True(condition())
+        Assert.True(condition(), "waited in vain at line " & line)
     End Sub
 
     ''' <summary>Answers the next modal dialog (message box or input box) by clicking the button with this text.</summary>
@@ -106,7 +106,9 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ListsEachCardFileWithItsFields()
         Using w As New WorkFolder()
-            w.Open()
+            w.Write("bad.vcf", "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:Bad;Bo" & vbCrLf)
+            w.Open(4)
+            Assert.Equal(w.Window.imgsSFLv.Images.Count - 1, w.Row("BAD").ImageIndex)
             Assert.Equal("Ann Lee", w.Row("ANN").SubItems(1).Text)
             Assert.Equal("+49 30 1234", w.Row("ANN").SubItems(2).Text)
             Assert.Equal("Stone Bob", w.Row("BOB").SubItems(1).Text)
@@ -135,6 +137,7 @@ Public Class MainWindowTests
         Using w As New WorkFolder()
             w.Open()
             w.Window.mnuList.PerformClick()
+            w.Window.Width = 700
             w.Window.fileCol4.PerformClick()
             ' Two clicks on the second header: ascending, then descending.
             WorkFolder.CallPrivate(w.Window.lvwView, "OnColumnClick", New ColumnClickEventArgs(1))
@@ -145,6 +148,7 @@ Public Class MainWindowTests
             Options.workFolder = New DirectoryInfo(w.Folder)
             Dim again As frmMain = w.Open()
             Assert.Equal(View.List, again.lvwView.View)
+            Assert.Equal(700, again.Width)
             Assert.True(again.fileCol4.Checked)
             Assert.Contains(again.lvwView.GetColAtIndex(4), again.lvwView.Columns.Cast(Of ColumnHeader))
             Assert.Equal(1, again.lvwView.SortColumn)
@@ -266,6 +270,38 @@ Public Class MainWindowTests
             w.Row("ANN").Selected = True
             Assert.Null(w.Window.frmImagePreview.picImage.Image)
             w.Window.frmImagePreview.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyPutsTheSelectedFilesOnTheClipboard()
+        Using w As New WorkFolder()
+            w.Open()
+            w.Row("ANN").Selected = True
+            w.Window.CopyToolStripMenuItem.PerformClick()
+            Assert.Equal({Path.Combine(w.Folder, "ann.vcf")}, Clipboard.GetDataObject().GetData(DataFormats.FileDrop))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowSkypeIsOfferedOnlyWhenThePlugInIsFound()
+        Using w As New WorkFolder()
+            Assert.False(w.Open().mnuSkype.Available)
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Skype\Plugins\skpCallManagerServer").SetValue("", w.Write("plugin.dll", ""))
+            Assert.True(w.Open().mnuSkype.Available)
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\Skype")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdateREVStampsTheCardOnEachEdit()
+        Using w As New WorkFolder()
+            w.Open().mnuUpdateREV.PerformClick()
+            Dim view As frmDataView = CreatefrmCardView(New vCardStream(w.Write("rev.vcf", "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:Rev;Ray;;;" & vbCrLf & "REV:20200101T000000" & vbCrLf & "END:VCARD" & vbCrLf)), 0)
+            Dim box As TextBox = view.pnlClient.Controls.OfType(Of TextBox).First()
+            box.SelectAll()
+            box.Paste("Ray2")
+            Assert.StartsWith(Format(Now, "yyyyMMdd"), view.vCardStream.vCardCollection(0).Getitem(Types.REV).GetValue())
         End Using
     End Sub
 
