@@ -427,9 +427,10 @@ Partial Public Class frmMain
 
         End If
 
-        ' A change is handled as remove plus add. Items are keyed by the upper-cased file name
-        ' without extension, so the match ignores case.
-        If e.ChangeType = WatcherChangeTypes.Deleted Or e.ChangeType = WatcherChangeTypes.Changed Then
+        ' A change, like a creation, is handled as remove plus add, so a new file reported as
+        ' changed before it is reported as created gets one row. Items are keyed by the
+        ' upper-cased file name without extension, so the match ignores case.
+        If e.ChangeType = WatcherChangeTypes.Deleted Or e.ChangeType = WatcherChangeTypes.Changed Or e.ChangeType = WatcherChangeTypes.Created Then
             lvwView.RemoveItem(Path.GetFileNameWithoutExtension(e.Name.ToUpper))
         End If
         If e.ChangeType = WatcherChangeTypes.Created Or e.ChangeType = WatcherChangeTypes.Changed Then

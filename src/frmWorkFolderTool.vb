@@ -80,6 +80,8 @@ Public MustInherit Class frmWorkFolderTool
         ' Only hidden, so the instance that frmMain keeps can be shown again.
         e.Cancel = True
         Hide()
+        ' Mono enables the window behind a dialog again only when the dialog really closes.
+        m_Creator.Enabled = True
     End Sub
 End Class
 

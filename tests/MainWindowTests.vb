@@ -162,6 +162,9 @@ Public Class MainWindowTests
             w.Open()
             w.Write("eve.vcf", WorkFolder.Ann.Replace("Ann Lee", "Eve Lee"))
             WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("EVE"))
+            ' A creation reported after the change that already listed the file.
+            WorkFolder.CallPrivate(w.Window, "FolderWatcher_Changed", Nothing, New FileSystemEventArgs(WatcherChangeTypes.Created, w.Folder, "eve.vcf"))
+            Assert.Single(w.Window.lvwView.Items.Find("EVE", False))
             File.Move(Path.Combine(w.Folder, "eve.vcf"), Path.Combine(w.Folder, "fay.vcf"))
             WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("FAY") AndAlso Not w.Window.lvwView.Items.ContainsKey("EVE"))
             w.Write("fay.vcf", WorkFolder.Ann.Replace("Ann Lee", "Fay Gold"))
@@ -340,8 +343,22 @@ Public Class ToolTests
     <Fact>
     Public Sub AddFormattedNameAddsFNFromNWhereItIsMissing()
         Using w As New WorkFolder()
-            Dim tool As New frmAddFormattedName(Nothing)
-            tool.ProcessWorkFolder(Worker)
+            Dim tool As frmAddFormattedName = w.Open().frmAddFormattedName
+            Dim ticks As Integer = 0
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       ticks += 1
+                                       If ticks = 1 Then
+                                           tool.btnStart.PerformClick()
+                                       ElseIf (tool.prgBar.Value = 100 AndAlso tool.btnStart.Enabled) OrElse ticks > 100 Then
+                                           timer.Stop()
+                                           tool.Close()
+                                       End If
+                                   End Sub
+            timer.Start()
+            w.Window.AddFormattedNameToolStripMenuItem.PerformClick()
+            ' The tool only hides on close; the main window must take input again.
+            Assert.True(w.Window.Enabled)
             Assert.Contains("FN:Stone Bob" & vbCrLf & "N:Stone;Bob;;;", w.Read("bob.vcf"))
             Assert.Equal(WorkFolder.Ann, w.Read("ann.vcf"))
         End Using
