@@ -50,6 +50,8 @@ Public Class frmSettings
         ' controls keep whatever was typed until reset.
         e.Cancel = True
         Me.Hide()
+        ' Mono enables the window behind a dialog again only when the dialog really closes.
+        mCaller.Enabled = True
 
     End Sub
 

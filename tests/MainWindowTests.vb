@@ -251,7 +251,9 @@ Public Class MainWindowTests
             WorkFolder.CallPrivate(settings, "btnOk_Click", Nothing, Nothing)
             Assert.Equal(w.Folder, Options.workFolder.FullName)
             settings.txtWorkingFolder.Text = other.Folder
-            WorkFolder.CallPrivate(settings, "btnOk_Click", Nothing, Nothing)
+            WorkFolder.Answer("OK")
+            w.Window.SettingsToolStripMenuItem.PerformClick()
+            Assert.True(w.Window.Enabled)
             Assert.Equal(other.Folder, w.Window.watcher_folder.Path)
             WorkFolder.WaitFor(Function() w.Window.lvwView.Items.Count = 0)
         End Using
