@@ -19,7 +19,8 @@ Public Class frmImagePreview
     ''' Shows the image at its size; Nothing clears the preview.
     ''' </summary>
     Public Sub ShowImage(ByVal image As Image)
-        picImage.Image = image
+        ' A copy, as Mono may leave an image from Image.FromStream blank in the picture box.
+        picImage.Image = If(image Is Nothing, Nothing, New Bitmap(image))
         If image IsNot Nothing Then ClientSize = image.Size
     End Sub
 

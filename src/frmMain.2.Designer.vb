@@ -360,7 +360,7 @@ Partial Class frmMain
         '
         Me.fileCol6.Name = "fileCol6"
         Me.fileCol6.Size = New System.Drawing.Size(144, 22)
-        Me.fileCol6.Text = "E-mail"
+        Me.fileCol6.Text = "Note"
         '
         'fileCol7
         '
@@ -368,7 +368,7 @@ Partial Class frmMain
         Me.fileCol7.CheckState = System.Windows.Forms.CheckState.Checked
         Me.fileCol7.Name = "fileCol7"
         Me.fileCol7.Size = New System.Drawing.Size(144, 22)
-        Me.fileCol7.Text = "Note"
+        Me.fileCol7.Text = "E-mail"
         '
         'mnuDirections
         '

@@ -136,7 +136,7 @@ Partial Public Class frmMain
     Private Sub DeleteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem10.Click, DeleteToolStripMenuItem.Click
         ' The Delete shortcut must not remove cards while the user is editing text in the filter
         ' box.
-        If ActiveControl Is txtFilter Then Exit Sub
+        If txtFilter.Focused Then Exit Sub
         If Me.lvwView.SelectedItems.Count = 0 Then
             MessageBox("Please select a contact first", Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
@@ -157,6 +157,15 @@ Partial Public Class frmMain
             End Try
         End If
     End Sub
+
+    ''' <summary>
+    ''' While the filter box is edited, the Delete key edits its text instead of running the Delete
+    ''' shortcut.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If keyData = Keys.Delete AndAlso txtFilter.Focused Then Return False
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
 
     Private Sub MergeToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles MergeToolStripMenuItem1.Click, ToolStripMenuItem11.Click
         ' Merging needs at least two cards, since one card would only be copied.

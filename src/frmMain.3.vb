@@ -463,9 +463,10 @@ Partial Public Class frmMain
             Exit Sub
         End Try
 
-        ' The old name is always removed. The new name is added back only if it matches the
-        ' current filter.
+        ' The old name is always removed, and so is a row of the new name when the rename
+        ' replaced a listed file. The new name is added back only if it matches the current filter.
         lvwView.RemoveItem(Path.GetFileNameWithoutExtension(e.OldName.ToUpper))
+        lvwView.RemoveItem(Path.GetFileNameWithoutExtension(e.Name.ToUpper))
         Dim f As FileInfo
         For Each f In Options.workFolder.GetFiles(Filter)
             If f.FullName.ToUpper = e.FullPath.ToUpper Then

@@ -26,8 +26,8 @@ Public Class frmRenameFormattedName
         ' reusable.
         e.Cancel = True
         Me.Hide()
-        ' Mono enables the window behind a dialog again only when the dialog really closes.
-        m_Creator.Enabled = True
+        ' Mono enables the windows that a dialog disabled again only when the dialog really closes.
+        For Each f As Form In Application.OpenForms : f.Enabled = True : Next
     End Sub
 
     Private Sub RenameFiles(ByVal worker As System.ComponentModel.BackgroundWorker, ByVal e As DoWorkEventArgs)

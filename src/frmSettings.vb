@@ -50,8 +50,8 @@ Public Class frmSettings
         ' controls keep whatever was typed until reset.
         e.Cancel = True
         Me.Hide()
-        ' Mono enables the window behind a dialog again only when the dialog really closes.
-        mCaller.Enabled = True
+        ' Mono enables the windows that a dialog disabled again only when the dialog really closes.
+        For Each f As Form In Application.OpenForms : f.Enabled = True : Next
 
     End Sub
 
