@@ -195,12 +195,15 @@ Public Class ListViewPlus
     End Sub
 
     Public Sub Print()
+        ' Mono's preview leaves its own controller on the document, and Print leaves the printer's.
+        Document.PrintController = New StandardPrintController()
         Using dialog As New PrintDialog With {.Document = Document}
             If dialog.ShowDialog() = DialogResult.OK Then Document.Print()
         End Using
     End Sub
 
     Public Sub PrintPreview()
+        Document.PrintController = New StandardPrintController()
         Using dialog As New PrintPreviewDialog With {.Document = Document}
             dialog.ShowDialog()
         End Using
@@ -217,7 +220,7 @@ Public Class ListViewPlus
     Private Sub Document_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles Document.PrintPage
         Dim bounds As Rectangle = e.MarginBounds
         Dim y As Single = bounds.Top
-        e.Graphics.DrawString(Title, FontTitleDoc, New SolidBrush(colorTitleDoc), bounds.Left, y)
+        DrawPageString(e.Graphics, Title, FontTitleDoc, New SolidBrush(colorTitleDoc), New RectangleF(bounds.Left, y, bounds.Width, bounds.Height))
         y += FontTitleDoc.GetHeight(e.Graphics) + 4
         Dim total As Integer = Math.Max(1, Columns.Cast(Of System.Windows.Forms.ColumnHeader).Sum(Function(c) c.Width))
         Dim row As Integer = -1
@@ -229,7 +232,7 @@ Public Class ListViewPlus
             For i As Integer = 0 To Columns.Count - 1
                 Dim width As Single = CSng(Columns(i).Width * bounds.Width / total)
                 Dim text As String = If(row = -1, Columns(i).Text, Items(PrintedRows).SubItems(i).Text)
-                e.Graphics.DrawString(text, font, brush, New RectangleF(x, y, width, height))
+                DrawPageString(e.Graphics, text, font, brush, New RectangleF(x, y, width, height))
                 If drawgrid Then e.Graphics.DrawRectangle(Pens.Gray, x, y, width, height)
                 x += width
             Next

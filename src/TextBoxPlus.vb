@@ -66,6 +66,8 @@ Public Class TextBoxPlusWithProps
 
     Public Sub New(ByVal item As Object)
         UndoText = Nothing
+        ' Mono's TextBox brings a menu of its own, which a right-click would show instead.
+        ContextMenu = Nothing
         ContextMenuStrip = New ContextMenuStrip
         ErasevItemMenu = ContextMenuStrip.Items.Add("Erase item", Nothing, Sub() RaiseEvent ErasevItem(Me, item))
         ' Undo and Clear change the text for the user, so they mark it Modified like an edit.

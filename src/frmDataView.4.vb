@@ -326,7 +326,7 @@ Partial Public Class frmDataView
         End If
 
         ' The user sees and types a 1-based position, which is converted to 0-based below.
-        Dim RecordIndex As String = InputBox("MsgToIndex", "MsgNext", CType(vCardIndex + 1, String))
+        Dim RecordIndex As String = InputBox(GetStrValue("MsgToIndex"), GetStrValue("MsgTitleToIndex"), CType(vCardIndex + 1, String))
 
         If RecordIndex <> String.Empty Then
             Try

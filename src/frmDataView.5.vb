@@ -162,6 +162,9 @@ Partial Public Class frmDataView
             ' Printing and preview are skipped when there are no cards.
             If vCardStream.vCardCollection.Count > 0 Then
                 Dim dialog As New PrintDialog()
+                ' Mono's preview leaves its own controller on the document, and Print leaves the
+                ' printer's.
+                myDoc.PrintController = New StandardPrintController()
                 dialog.Document = myDoc
                 If dialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                     myDoc.Print()
@@ -176,6 +179,7 @@ Partial Public Class frmDataView
         Dim ppd As New PrintPreviewDialog()
         Try
             If vCardStream.vCardCollection.Count > 0 Then
+                myDoc.PrintController = New StandardPrintController()
                 ppd.Document = myDoc
                 ppd.WindowState = FormWindowState.Maximized
                 ppd.ShowDialog()
@@ -217,14 +221,14 @@ Partial Public Class frmDataView
         myRectangle.Y = ReferenceY + 2
         myRectangle.Width = ClientLeft
         myRectangle.Height = lineHeight
-        e.Graphics.DrawString(fieldName, fnt, Brushes.Black, myRectangle, strFormat)
+        DrawPageString(e.Graphics, fieldName, fnt, Brushes.Black, myRectangle, strFormat)
         strFormat.Alignment = StringAlignment.Near
         e.Graphics.DrawRectangle(Pens.Black, PreviousLeft + ClientLeft, ReferenceY, e.MarginBounds.Width - ClientLeft, lineHeight)
         myRectangle.X = PreviousLeft + 1 + ClientLeft
         myRectangle.Y = ReferenceY + 2
         myRectangle.Width = e.MarginBounds.Width - ClientLeft - 1
         myRectangle.Height = lineHeight
-        e.Graphics.DrawString(fieldValue, fnt, Brushes.Black, myRectangle, strFormat)
+        DrawPageString(e.Graphics, fieldValue, fnt, Brushes.Black, myRectangle, strFormat)
         If Not collImg Is Nothing Then  ' we have a logo to add to the print
             Dim i As Integer
             myRectangle.X = e.MarginBounds.Right
@@ -241,7 +245,7 @@ Partial Public Class frmDataView
                     Dim imgWidth As Single = e.Graphics.MeasureString(collImg(i), fnt).Width
                     myRectangle.X = myRectangle.X - imgWidth
                     myRectangle.Width = imgWidth
-                    e.Graphics.DrawString(collImg(i), fnt, Brushes.Black, myRectangle, strFormat)
+                    DrawPageString(e.Graphics, collImg(i), fnt, Brushes.Black, myRectangle, strFormat)
                 End If
             Next
         End If
@@ -265,7 +269,7 @@ Partial Public Class frmDataView
         myRectangle.Y = ReferenceY + 2
         myRectangle.Width = ClientLeft
         myRectangle.Height = imgHeight
-        e.Graphics.DrawString(fieldName, fnt, Brushes.Black, myRectangle, strFormat)
+        DrawPageString(e.Graphics, fieldName, fnt, Brushes.Black, myRectangle, strFormat)
         myRectangle.X = PreviousLeft + ClientLeft
         myRectangle.Y = ReferenceY
         myRectangle.Width = imgWidth

@@ -30,7 +30,7 @@ Partial Public Class frmDataView
         Dim format1 As New StringFormat
         format1.Alignment = StringAlignment.Center
 
-        e.Graphics.DrawString(Me.vCardStream.FileInfo.Name, Me.Font, _
+        DrawPageString(e.Graphics, Me.vCardStream.FileInfo.Name, Me.Font, _
           New SolidBrush(Color.Black), r1, format1)
 
         ' Moves below the title. The step matches the height of the title rectangle.
@@ -42,10 +42,10 @@ Partial Public Class frmDataView
         format.Alignment = StringAlignment.Center
         ' Incremented before drawing, so the first page shows 1.
         pageCounter += 1
-        e.Graphics.DrawString(pageCounter, Me.Font, _
+        DrawPageString(e.Graphics, pageCounter, Me.Font, _
           New SolidBrush(Color.Black), FooterRect, format)
         format.Alignment = StringAlignment.Far
-        e.Graphics.DrawString(Date.Today, Me.Font, _
+        DrawPageString(e.Graphics, Date.Today, Me.Font, _
           New SolidBrush(Color.Black), FooterRect, format)
 
         ' The footer is drawn starting at this line, so entries must end above it.

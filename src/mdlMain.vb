@@ -54,6 +54,21 @@ Public Module mdlMain
     End Function
 
     ''' <summary>
+    ''' Draws text into a layout rectangle of a page, printed or previewed. Mono's printer page, the
+    ''' only one without visible bounds, places text in points while lines and images take the page
+    ''' unit (1/100 inch), and clips the text of a rectangle away: there the rectangle is given in
+    ''' points and its text is not clipped.
+    ''' </summary>
+    Public Sub DrawPageString(ByVal g As Graphics, ByVal text As String, ByVal font As Font, ByVal brush As Brush, ByVal rect As RectangleF, Optional ByVal format As StringFormat = Nothing)
+        If format Is Nothing Then format = New StringFormat()
+        If g.VisibleClipBounds.IsEmpty Then
+            rect = New RectangleF(rect.X * 0.72F, rect.Y * 0.72F, rect.Width * 0.72F, rect.Height * 0.72F)
+            format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoClip
+        End If
+        g.DrawString(text, font, brush, rect, format)
+    End Sub
+
+    ''' <summary>
     ''' Opens a document, folder or link with the program that the desktop gives it, as Browse Folder
     ''' does, through Explorer.
     ''' </summary>

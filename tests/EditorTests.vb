@@ -72,7 +72,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub NextAndLastStepThroughTheCards()
+    Public Sub NextLastAndGoToStepThroughTheCards()
         Using w As New WorkFolder(False), f As frmDataView = Open(w)
             f.ToolStripButtonNext.PerformClick()
             Assert.Equal(1, f.vCardIndex)
@@ -83,6 +83,10 @@ Public Class EditorTests
             Assert.Contains(Boxes(f), Function(b) b.Text = "Max Poe")
             Assert.False(f.ToolStripButtonNext.Enabled)
             Assert.False(Changed(f))
+            WorkFolder.Answer("OK", "2")
+            f.mnuGoToIndex.PerformClick()
+            Assert.Equal(1, f.vCardIndex)
+            Assert.Equal(GetStrValue("MsgTitleToIndex"), WorkFolder.AnsweredTitle)
         End Using
     End Sub
 
@@ -112,6 +116,8 @@ Public Class EditorTests
             Box(f, "123").ContextMenuStrip.Items(3).PerformClick()
             Assert.Equal(index, Card(f).vitems.IndexOf(tel))
             Dim b As TextBoxPlusWithProps = Box(f, "123")
+            ' A right-click shows Mono's menu of the box, where it has one, before the box's menu strip.
+            Assert.Null(GetType(Control).GetField("context_menu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(b))
             b.ClearvItemMenu.PerformClick()
             Assert.Equal("", tel.GetValue())
             b.UndovItemMenu.PerformClick()
@@ -120,6 +126,19 @@ Public Class EditorTests
             Assert.DoesNotContain(tel, Card(f).vitems.Cast(Of vItem))
             Assert.DoesNotContain(Boxes(f), Function(x) x.Text = "123")
             Assert.True(Changed(f))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomAndUnknownFieldsAreSavedUnderTheirOwnName()
+        Using w As New WorkFolder(False), f As frmDataView = CreatefrmCardView(New vCardStream(w.Write("im.vcf", "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:Doe;John;;;" & vbCrLf & "IMPP:xmpp:old@example.org" & vbCrLf & "END:VCARD" & vbCrLf)), 0)
+            TypeInto(Box(f, "xmpp:old@example.org"), "xmpp:new@example.org")
+            WorkFolder.Answer("OK", "MYFIELD")
+            f.mnuCUSTOM.PerformClick()
+            TypeInto(Boxes(f).Last(), "custom value")
+            Assert.True(f.save())
+            Assert.Contains("IMPP:xmpp:new@example.org" & vbCrLf & "CUSTOM;LABEL=MYFIELD:custom value" & vbCrLf, w.Read("im.vcf"))
+            Assert.Equal({"xmpp:new@example.org", "custom value"}, New vCardStream(Path.Combine(w.Folder, "im.vcf")).vCardCollection(0).vitems.Cast(Of vItem).Where(Function(i) i.type = Types.UNKNOW).Select(Function(i) i.GetValue))
         End Using
     End Sub
 

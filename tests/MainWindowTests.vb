@@ -64,8 +64,11 @@ Public Class WorkFolder
         Assert.True(condition(), "waited in vain at line " & line)
     End Sub
 
-    ''' <summary>Answers the next modal dialog (message box or input box) by clicking the button with this text.</summary>
-    Public Shared Sub Answer(ByVal button As String, Optional ByVal input As String = Nothing)
+    ''' <summary>The title of the last dialog that Answer answered.</summary>
+    Public Shared AnsweredTitle As String
+
+    ''' <summary>Answers the next modal dialog (message box or input box) by clicking the button with this text; stop the timer it gives where no dialog may come.</summary>
+    Public Shared Function Answer(ByVal button As String, Optional ByVal input As String = Nothing) As Timer
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
@@ -73,11 +76,12 @@ Public Class WorkFolder
                                        Dim controls = form.Controls.Cast(Of Control).ToList()
                                        If input IsNot Nothing Then controls.OfType(Of TextBox).First().Text = input
                                        Dim target = controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = button)
-                                       If target IsNot Nothing Then timer.Stop() : target.PerformClick()
+                                       If target IsNot Nothing Then timer.Stop() : AnsweredTitle = form.Text : target.PerformClick()
                                    Next
                                End Sub
         timer.Start()
-    End Sub
+        Return timer
+    End Function
 
     Public Shared Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.FlattenHierarchy).Invoke(target, args)
@@ -129,6 +133,7 @@ Public Class MainWindowTests
             Assert.Equal(2, list.Columns.IndexOf(phone))
             Assert.Equal("030 999", w.Row("BOB").SubItems(2).Text)
             Assert.Null(list.GetColAtIndex(8))
+            Assert.All(w.Window.ChooseDetailsToolStripMenuItem.DropDownItems.Cast(Of ToolStripMenuItem), Sub(i) Assert.Equal(i.Text, DirectCast(i.Tag, ColumnHeader).Text, ignoreCase:=True))
         End Using
     End Sub
 
@@ -169,6 +174,9 @@ Public Class MainWindowTests
             WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("FAY") AndAlso Not w.Window.lvwView.Items.ContainsKey("EVE"))
             w.Write("fay.vcf", WorkFolder.Ann.Replace("Ann Lee", "Fay Gold"))
             WorkFolder.WaitFor(Function() w.Window.lvwView.Items.ContainsKey("FAY") AndAlso w.Row("FAY").SubItems(1).Text = "Fay Gold")
+            ' A file renamed over the listed one, as editors save.
+            WorkFolder.CallPrivate(w.Window, "FolderWatcher_Renamed", Nothing, New RenamedEventArgs(WatcherChangeTypes.Renamed, w.Folder, "fay.vcf", "x.part"))
+            Assert.Single(w.Window.lvwView.Items.Find("FAY", False))
             File.Delete(Path.Combine(w.Folder, "fay.vcf"))
             WorkFolder.WaitFor(Function() Not w.Window.lvwView.Items.ContainsKey("FAY"))
         End Using
@@ -195,6 +203,13 @@ Public Class MainWindowTests
             WorkFolder.Answer("Yes")
             w.Window.DeleteToolStripMenuItem.PerformClick()
             Assert.False(File.Exists(Path.Combine(w.Folder, "bob.vcf")))
+            ' In the filter box the Delete key edits the text.
+            w.Window.Activate()
+            w.Window.txtFilter.Focus()
+            WorkFolder.WaitFor(Function() w.Window.txtFilter.Focused)
+            Dim unexpected As Timer = WorkFolder.Answer("OK")
+            Assert.False(WorkFolder.CallPrivate(w.Window, "ProcessCmdKey", Message.Create(w.Window.txtFilter.Control.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero), Keys.Delete))
+            unexpected.Stop()
             WorkFolder.WaitFor(Function() Not w.Window.lvwView.Items.ContainsKey("BOB"))
         End Using
     End Sub
@@ -346,6 +361,7 @@ Public Class ToolTests
     Public Sub AddFormattedNameAddsFNFromNWhereItIsMissing()
         Using w As New WorkFolder()
             Dim tool As frmAddFormattedName = w.Open().frmAddFormattedName
+            w.Window.FindDuplicatesToolStripMenuItem.PerformClick()
             Dim ticks As Integer = 0
             Dim timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
@@ -359,8 +375,10 @@ Public Class ToolTests
                                    End Sub
             timer.Start()
             w.Window.AddFormattedNameToolStripMenuItem.PerformClick()
-            ' The tool only hides on close; the main window must take input again.
+            ' The tool only hides on close; the windows open before it must take input again.
             Assert.True(w.Window.Enabled)
+            Assert.True(w.Window.frmFindDuplicates.Enabled)
+            w.Window.frmFindDuplicates.Hide()
             Assert.Contains("FN:Stone Bob" & vbCrLf & "N:Stone;Bob;;;", w.Read("bob.vcf"))
             Assert.Equal(WorkFolder.Ann, w.Read("ann.vcf"))
         End Using

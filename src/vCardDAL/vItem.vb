@@ -185,7 +185,9 @@ Namespace vCardDAL
             If group Then
                 str.Append(groupP & ".")
             End If
-            str.Append(type.ToString)
+            ' An unknown property's own name, with the parameters read with it, is the first entry of
+            ' props, so it is written in place of the type.
+            If type = Types.UNKNOW AndAlso props.Count > 0 Then str.Append(props(0)) Else str.Append(type.ToString)
             ' For X types the display label follows "-", giving back the X- name the constructor
             ' read it from.
             If type.ToString = Types.X.ToString Then
@@ -235,6 +237,7 @@ Namespace vCardDAL
             ' written as ";" plus ToString, so enums come out as member names. Entries of any
             ' other type are skipped.
             For Each en As Object In props
+                If type = Types.UNKNOW AndAlso en Is props(0) Then Continue For
                 If TypeOf en Is String Then
                     str.Append(";" & en.ToString)
                 ElseIf TypeOf en Is [Enum] Then
