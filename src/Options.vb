@@ -97,6 +97,7 @@
         KeepCustomUpperCase = reg.GetValue("KeepCustomUpperCase", True)
         AddNewLineToImages = reg.GetValue("AddNewLineToImages", False)
         Custom = reg.GetValue("Custom", "")
+        reg.Close()
     End Sub
 
     Private Shared Sub WriteElement(ByVal xml As System.Xml.XmlTextWriter, ByVal element As String, ByVal Value As Integer)
@@ -162,6 +163,7 @@
             reg.SetValue("Column" & i & "Visible", ColumnsVisible(i))
         Next
         reg.SetValue("Custom", Custom)
+        reg.Close()
     End Sub
 
     ''' <summary>

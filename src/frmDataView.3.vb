@@ -119,6 +119,8 @@ Partial Public Class frmDataView
             End If
             If vItem.Language IsNot Nothing Then
                 languageText = StringLanguage & vItem.Language.Name & ")"
+            Else
+                languageText = String.Empty
             End If
             Select Case vItem.type
                 ' BEGIN produces no field.

@@ -79,7 +79,12 @@ Partial Public Class frmDataView
             End If
 
             ' The typed name is placed in the work folder and ".vcf" is appended.
-            vCardStream.FileInfo = New FileInfo(Options.workFolder.FullName & "\" & FileName & ".vcf")
+            Try
+                vCardStream.FileInfo = New FileInfo(Options.workFolder.FullName & "\" & FileName & ".vcf")
+            Catch ex As Exception
+                MessageBox(ex.Message, "error", 0, MessageBoxIcon.Error)
+                Return False
+            End Try
 
             If vCardStream.FileInfo.Exists Then
                 If MessageBox("MsgFileExists", "MsgTitleFileExists", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, vCardStream.FileInfo.Name) = DialogResult.No Then
@@ -286,7 +291,11 @@ Partial Public Class frmDataView
         If savFileDialog.ShowDialog = DialogResult.OK Then
             ' Exports only the current card. Unlike Save As, FileInfo, the title and HasChanged
             ' stay as they were.
-            vCardStream.SaveAs(savFileDialog.FileName, vCardIndex) 'Saves the vCard
+            Try
+                vCardStream.SaveAs(savFileDialog.FileName, vCardIndex) 'Saves the vCard
+            Catch ex As Exception
+                MessageBox(ex.Message, "error", 0, MessageBoxIcon.Error)
+            End Try
         End If
     End Sub
 
@@ -299,7 +308,7 @@ Partial Public Class frmDataView
         If DeleteSingle() Then
             ' If the deleted card was at the last position, the index steps back so it points at
             ' an existing card after the reload. With a single card this leaves -1.
-            If vCardIndex = vCardStream.vCardCollection.Count - 1 Then
+            If vCardIndex = vCardStream.vCardCollection.Count Then
                 vCardIndex -= 1
             End If
 

@@ -105,9 +105,10 @@ Partial Public Class frmDataView
                     type = vCardDAL.PhotoTypes.DIB.ToString
                     OrgImg.Save(ms, OrgImg.RawFormat)
             End Select
+            OrgImg.Dispose()
 
             ' An empty result adds nothing to the card.
-            Value = EncodeByte(ms.GetBuffer)
+            Value = EncodeByte(ms.ToArray)
             ms.Close()
             If Value = "" Then Exit Sub
 
@@ -155,6 +156,7 @@ Partial Public Class frmDataView
 
         ssFormat.FormatFlags = StringFormatFlags.DirectionVertical
         e.Graphics.DrawString("AutoNumberPagesToPrintCenter", font, myBrush, r, ssFormat)
+        font.Dispose() : myBrush.Dispose() : ssFormat.Dispose()
     End Sub
 
     Private Sub mnuPrint_Click()
@@ -237,7 +239,7 @@ Partial Public Class frmDataView
             For i = collImg.Count - 1 To 0 Step -1
                 If TypeOf (collImg(i)) Is Image Then
                     Dim imgCurrent As Image = collImg(i)
-                    myRectangle.X = myRectangle.X - imgCurrent.Height
+                    myRectangle.X = myRectangle.X - imgCurrent.Width
                     myRectangle.Width = imgCurrent.Width
                     myRectangle.Height = imgCurrent.Height
                     e.Graphics.DrawImage(imgCurrent, myRectangle)

@@ -159,20 +159,22 @@ Partial Public Class frmDataView
                             Dim pictureData As Byte() = vItem.GetByteValue
                             ' Empty picture data prints nothing.
                             If pictureData.Length <> 0 Then
-                                Dim x As New System.IO.MemoryStream(pictureData)
-                                Try
-                                    Dim i As Image = Drawing.Image.FromStream(x)
-                                    If topMargin + i.Height < bottomMargin Then
-                                        addImage(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, i)
-                                    ElseIf e.MarginBounds.Top + CInt(Font.GetHeight()) + 5 + i.Height >= bottomMargin Then
-                                        addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, "#Binary Data#", props)
-                                    Else
-                                        e.HasMorePages = True
-                                        Return
-                                    End If
-                                Catch ex As Exception
-                                    MessageBox(OStrings.picture_load_error, OStrings.picture_load_error_header, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                End Try
+                                Using x As New System.IO.MemoryStream(pictureData)
+                                    Try
+                                        Using i As Image = Drawing.Image.FromStream(x)
+                                            If topMargin + i.Height < bottomMargin Then
+                                                addImage(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, i)
+                                            ElseIf e.MarginBounds.Top + CInt(Font.GetHeight()) + 5 + i.Height >= bottomMargin Then
+                                                addText(e, Me.Font, leftMargin, topMargin, vItem.displaylabel, "#Binary Data#", props)
+                                            Else
+                                                e.HasMorePages = True
+                                                Return
+                                            End If
+                                        End Using
+                                    Catch ex As Exception
+                                        MessageBox(OStrings.picture_load_error, OStrings.picture_load_error_header, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End Try
+                                End Using
                             End If
                         End If
                     Case Else
@@ -395,7 +397,7 @@ Partial Public Class frmDataView
         Dim fi As String = Me.vCardStream.FileInfo.DirectoryName
         ' A version 2 card is removed after export, so i is not advanced and the card that moves
         ' into position i is checked next.
-        While i < Me.vCardStream.vCardCollection.Count - 1
+        While i < Me.vCardStream.vCardCollection.Count
             If Me.vCardStream.vCardCollection(i).vCardVersion = 2 Then
                 Dim Common As New vCardStream(Options.newtemplate.FullName)
                 ' The template card is cut down to its first item. The source card's items, except

@@ -45,7 +45,9 @@ Public Class frmFindDuplicates
             lvwView.Refresh()
             Dim g As Graphics = CreateGraphics()
             Dim Sz As Size = lvwView.Size
+            Dim previous As Image = picView.Image
             picView.Image = New Bitmap(Sz.Width, Sz.Height, g)
+            If previous IsNot Nothing Then previous.Dispose()
             Dim g2 As Graphics = Graphics.FromImage(picView.Image)
             Dim dc1 As IntPtr = g.GetHdc
             Dim dc2 As IntPtr = g2.GetHdc
@@ -53,6 +55,7 @@ Public Class frmFindDuplicates
             ' Both device contexts must be released before either Graphics object is used again.
             g.ReleaseHdc(dc1)
             g2.ReleaseHdc(dc2)
+            g.Dispose() : g2.Dispose()
             lvwView.Visible = False
         End If
     End Sub
@@ -83,7 +86,7 @@ Public Class frmFindDuplicates
 
 #Region " ListView Methods "
     ''' <summary>
-    ''' Looks through the rows after the first that share its file pair. It returns True when the
+    ''' Looks through the rows after the first that share its card pair. It returns True when the
     ''' given item of the second card is the matching item of another such row, so that value is not
     ''' copied into the first card.
     ''' </summary>
@@ -93,9 +96,9 @@ Public Class frmFindDuplicates
 
         Dim I As Integer = 1
         Dim firstItem As myListViewItem = Me.GetItem(0)
-        While I < lvwView.Items.Count - 1
+        While I < lvwView.Items.Count
             Dim actItem As myListViewItem = Me.GetItem(I)
-            If actItem.a.FileInfo.FullName = firstItem.a.FileInfo.FullName AndAlso actItem.b.FileInfo.FullName = firstItem.b.FileInfo.FullName Then
+            If actItem.a.FileInfo.FullName = firstItem.a.FileInfo.FullName AndAlso actItem.b.FileInfo.FullName = firstItem.b.FileInfo.FullName AndAlso actItem.aindex = firstItem.aindex AndAlso actItem.bindex = firstItem.bindex Then
                 If current_aitem Is actItem.bitem Then
                     noContinue = True
                     Exit While
@@ -223,13 +226,13 @@ Public Class frmFindDuplicates
             Dim actItem As myListViewItem
             oldfile = Doppeleintrag.a
             newfile = Doppeleintrag.b
-            ' Removes every leading row for the same file pair, since the loop above already
+            ' Removes every leading row for the same card pair, since the loop above already
             ' merged everything that pair could add. This relies on rows of one pair being
-            ' contiguous, which holds because CheckForDuplicates finishes one file pair before
+            ' contiguous, which holds because CheckForDuplicates finishes one card pair before
             ' starting the next.
             While lvwView.Items.Count > 0
                 actItem = GetItem(0)
-                If actItem.a.FileInfo.FullName <> oldfile.FileInfo.FullName OrElse actItem.b.FileInfo.FullName <> newfile.FileInfo.FullName Then
+                If actItem.a.FileInfo.FullName <> oldfile.FileInfo.FullName OrElse actItem.b.FileInfo.FullName <> newfile.FileInfo.FullName OrElse actItem.aindex <> Doppeleintrag.aindex OrElse actItem.bindex <> Doppeleintrag.bindex Then
                     Exit While
                 End If
 

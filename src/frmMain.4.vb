@@ -261,6 +261,7 @@ Partial Public Class frmMain
                 ' again.
                 g.ReleaseHdc(vcomHdl)
                 bmg.ReleaseHdc(bmHdc)
+                g.Dispose() : bmg.Dispose()
                 Me.lvwView.Visible = False
             End If
         End If

@@ -104,8 +104,10 @@ Public Class frmRenameFormattedName
     End Sub
 
     Private Sub backgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles backgroundWorker.RunWorkerCompleted
-        ' Also runs after cancellation or an exception, so controls are always re-enabled.
+        ' Also runs after cancellation or an exception, so controls are always re-enabled; an
+        ' exception is reported.
         EnableDisableControls(True)
+        If e.Error IsNot Nothing Then mdlMain.MessageBox(e.Error.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 End Class

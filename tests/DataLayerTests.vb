@@ -35,6 +35,11 @@ Namespace DataLayer
             Assert.Equal(3, s.vCardCollection.Count)
             s.Save()
             Assert.Equal(All.Replace("|", vbCrLf), File.ReadAllText(p))
+            ' A stream for a file that is not there yet writes the cards added to it.
+            Dim added As New vCardStream(p & ".new.vcf")
+            added.vCardCollection.Add(s.vCardCollection(2))
+            added.Save()
+            Assert.Equal(s.vCardCollection(2).ToString, File.ReadAllText(p & ".new.vcf"))
         End Sub
 
         <Fact>
@@ -134,6 +139,8 @@ Namespace DataLayer
             s.DeleteSingle(1)
             Assert.Equal("BEGIN:VCARD|FN:C|END:VCARD|", File.ReadAllText(q).Replace(vbCrLf, "|"))
             Assert.Equal("BEGIN:VCARD|FN:A|END:VCARD|BEGIN:VCARD|FN:C|END:VCARD|", File.ReadAllText(p).Replace(vbCrLf, "|"))
+            s.Save()
+            Assert.Equal("BEGIN:VCARD|FN:A|END:VCARD|BEGIN:VCARD|FN:C|END:VCARD|", File.ReadAllText(p).Replace(vbCrLf, "|"))
         End Sub
 
         ' Two single cards and a two-card file, which the exporters skip.
@@ -203,6 +210,8 @@ Namespace DataLayer
             Assert.Equal({"a\;b", "a;b", "a;b"}, {c(0).Getitem(Types.ROLE).GetValue, c(1).Getitem(Types.ROLE).GetValue, c(2).Getitem(Types.ROLE).GetValue})
             Assert.NotNull(c(2).Getitem(Types.ANNIVERSARY))
             Assert.Equal(TelTypes.WORK, c(2).Getitem(Types.TEL).props(0))
+            ' A version 3 photo given by VALUE=URL is read as a link.
+            Assert.Equal(ValueLocations.URL, Cards("BEGIN:VCARD|VERSION:3.0|PHOTO;VALUE=URL:http://a.example/p.png|END:VCARD|")(0).Getitem(Types.PHOTO).valuelocation)
         End Sub
 
         <Fact>

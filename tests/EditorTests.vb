@@ -143,6 +143,58 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub PhotoFromAFileKeepsExactlyItsBytes()
+        Using w As New WorkFolder(False), f As frmDataView = Open(w), picture As New Bitmap(5, 3)
+            Dim file As String = Path.Combine(w.Folder, "pic.bmp")
+            picture.Save(file, Imaging.ImageFormat.Bmp)
+            WorkFolder.Answer("Open", file)
+            f.mnuPHOTO.PerformClick()
+            Dim bytes As Byte() = Card(f).Getitem(Types.PHOTO).GetByteValue()
+            ' A bitmap file states its own length at offset 2.
+            Assert.Equal(BitConverter.ToInt32(bytes, 2), bytes.Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveSelectionAsWritesTheCardAndReportsATargetInUse()
+        Using w As New WorkFolder(False), f As frmDataView = Open(w, 1)
+            Dim target As String = w.Write("jane.vcf", "")
+            f.savFileDialog.OverwritePrompt = False
+            Using lock As New FileStream(target, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                WorkFolder.Answer("Save", target)
+                Dim report As Timer = WorkFolder.Answer("OK")
+                f.mnuSplit.PerformClick()
+                WorkFolder.WaitFor(Function() Not report.Enabled)
+                Assert.Equal(GetStrValue("error"), WorkFolder.AnsweredTitle)
+            End Using
+            WorkFolder.Answer("Save", target)
+            f.mnuSplit.PerformClick()
+            Assert.Equal(1, New vCardStream(target).vCardCollection.Count)
+            Assert.Contains("FN:Jane Roe", w.Read("jane.vcf"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteSingleCardRemovesTheLastCardAndStepsBack()
+        Using w As New WorkFolder(False), f As frmDataView = Open(w, 2)
+            WorkFolder.Answer("Yes")
+            f.mnuDeleteSingle.PerformClick()
+            Assert.Equal(1, f.vCardIndex)
+            Assert.Equal("2 of 2", f.lblPos.Text)
+            Assert.DoesNotContain("Max Poe", w.Read("three.vcf"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConvertVersion2CardsMovesEachIntoAFileOfItsOwn()
+        Using w As New WorkFolder(False), f As frmDataView = CreatefrmCardView(New vCardStream(w.Write("two.vcf", Three.Replace("VERSION:3.0" & vbCrLf & "N:Poe;Max;;;", "VERSION:2.1" & vbCrLf & "N:Poe;Max"))), 0)
+            f.ToolStripButton1.PerformClick()
+            Assert.Contains("N:Poe;Max" & vbCrLf, w.Read("1kkk.vcf"))
+            Assert.Equal(2, New vCardStream(Path.Combine(w.Folder, "two.vcf")).vCardCollection.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CleanupMenuErasesEmptyEntries()
         Using w As New WorkFolder(False), f As frmDataView = Open(w)
             f.mnuEraseEmptyEntries.PerformClick()

@@ -67,14 +67,14 @@ Public Class WorkFolder
     ''' <summary>The title of the last dialog that Answer answered.</summary>
     Public Shared AnsweredTitle As String
 
-    ''' <summary>Answers the next modal dialog (message box or input box) by clicking the button with this text; stop the timer it gives where no dialog may come.</summary>
+    ''' <summary>Answers the next modal dialog (message box, input box or file dialog) by clicking the button with this text; stop the timer it gives where no dialog may come.</summary>
     Public Shared Function Answer(ByVal button As String, Optional ByVal input As String = Nothing) As Timer
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If Not form.Modal Then Continue For
                                        Dim controls = form.Controls.Cast(Of Control).ToList()
-                                       If input IsNot Nothing Then controls.OfType(Of TextBox).First().Text = input
+                                       If input IsNot Nothing Then controls.First(Function(c) TypeOf c Is TextBox OrElse (TypeOf c Is ComboBox AndAlso DirectCast(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)).Text = input
                                        Dim target = controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = button)
                                        If target IsNot Nothing Then timer.Stop() : AnsweredTitle = form.Text : target.PerformClick()
                                    Next
@@ -429,6 +429,41 @@ Public Class ToolTests
             Assert.Contains("NOTE:met in Rome", w.Read(kept))
             Assert.Contains("URL:http://bob.example", w.Read(kept))
             Assert.Equal(1, Directory.GetFiles(w.Folder, "bob*.vcf").Length)
+        End Using
+        ' Two files of two cards each: the second card pair is merged too.
+        Using w As New WorkFolder(False)
+            w.Write("a.vcf", WorkFolder.Ann & WorkFolder.Bob)
+            w.Write("b.vcf", WorkFolder.Ann & WorkFolder.Bob.Replace("URL:http://bob.example", "NOTE:met in Rome"))
+            Dim finder As New frmFindDuplicates(Nothing)
+            finder.chkN.Checked = True
+            WorkFolder.CallPrivate(finder, "CheckForDuplicates", Worker, New DoWorkEventArgs(Nothing))
+            WorkFolder.CallPrivate(finder, "GetNextItemAsync", Worker, New DoWorkEventArgs(Nothing))
+            Assert.Contains({w.Read("a.vcf"), w.Read("b.vcf")}, Function(t) t.Contains("NOTE:met in Rome") AndAlso t.Contains("URL:http://bob.example"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenameFormattedNameReportsAFailure()
+        Using w As New WorkFolder()
+            Dim tool As frmRenameFormattedName = w.Open().frmRenameFormattedName
+            Dim report As Timer = Nothing
+            Dim ticks As Integer = 0
+            Dim timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       ticks += 1
+                                       If ticks = 1 Then
+                                           report = WorkFolder.Answer("OK")
+                                           tool.btnStart.PerformClick()
+                                       ElseIf Not report.Enabled OrElse ticks > 100 Then
+                                           timer.Stop()
+                                           tool.Close()
+                                       End If
+                                   End Sub
+            timer.Start()
+            w.Window.RenameFormattedNameToolStripMenuItem.PerformClick()
+            Dim answered As Boolean = Not report.Enabled
+            report.Stop()
+            Assert.True(answered)
         End Using
     End Sub
 

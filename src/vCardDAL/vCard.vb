@@ -27,9 +27,9 @@ Public Class vCardStream
 	Public Sub Save()
 
 		Try
-			Dim writer As New StreamWriter(FileInfo.FullName, False, Encoding)
-			writer.Write(ToString)
-			writer.Close()
+			Using writer As New StreamWriter(FileInfo.FullName, False, Encoding)
+				writer.Write(ToString)
+			End Using
 		Catch ex As UnauthorizedAccessException
 			Throw New Exception("Error writing to : " & FileInfo.FullName & Environment.NewLine & "The file is marked as read only")
 		Catch ex As Exception
@@ -40,9 +40,9 @@ Public Class vCardStream
 	Public Sub SaveAs(ByVal FileName As String)
 
 		Try
-			Dim writer As New StreamWriter(FileName, False, Encoding)
-			writer.Write(ToString)
-			writer.Close()
+			Using writer As New StreamWriter(FileName, False, Encoding)
+				writer.Write(ToString)
+			End Using
 		Catch ex As Exception
 			Throw New Exception("Error writing to !" & Environment.NewLine & ex.Message)
 		End Try
@@ -51,9 +51,9 @@ Public Class vCardStream
 	Public Sub SaveAs(ByVal FileName As String, ByVal Index As Integer)
 
 		Try
-			Dim writer As New StreamWriter(FileName, False, Encoding)
-			writer.Write(vCardCollection(Index).ToString)
-			writer.Close()
+			Using writer As New StreamWriter(FileName, False, Encoding)
+				writer.Write(vCardCollection(Index).ToString)
+			End Using
 		Catch ex As Exception
 			Throw New Exception("Error writing to file:" & Environment.NewLine & ex.Message)
 		End Try
@@ -61,17 +61,17 @@ Public Class vCardStream
 	End Sub
 	Public Sub DeleteSingle(ByVal Index As Integer)
 		Try
-			Dim writer As New StreamWriter(FileInfo.FullName, False, Encoding)
+			Using writer As New StreamWriter(FileInfo.FullName, False, Encoding)
 
-			' Rewrites the file with every card except Index but leaves vCardCollection unchanged,
-			' so the list in memory still holds the deleted card. An Index outside the range
-			' writes every card back.
-			For i As Integer = 0 To vCardCollection.Count - 1
-				If i <> Index Then
-					writer.Write(vCardCollection(i).ToString)
-				End If
-			Next
-			writer.Close()
+				' Rewrites the file with every card except Index, then drops that card from the list
+				' in memory too. An Index outside the range writes every card back.
+				For i As Integer = 0 To vCardCollection.Count - 1
+					If i <> Index Then
+						writer.Write(vCardCollection(i).ToString)
+					End If
+				Next
+			End Using
+			If Index >= 0 AndAlso Index < vCardCollection.Count Then vCardCollection.RemoveAt(Index)
 		Catch ex As UnauthorizedAccessException
 			Throw New Exception("Error writing to : " & FileInfo.FullName & Environment.NewLine & "The file is marked as read only")
 		Catch ex As Exception
@@ -81,9 +81,9 @@ Public Class vCardStream
 
 
 	Public Overrides Function ToString() As String
-		' Any positive StreamError, such as a missing file, yields an empty string, so Save then
-		' writes an empty file.
-		If StreamError > 0 Then
+		' A stream marked 1, an embedded card's temporary file, yields an empty string; a stream for
+		' a missing file (2) gives the cards added to it.
+		If StreamError = 1 Then
 			Return ""
 		End If
 		Dim sb As New StringBuilder()

@@ -712,7 +712,7 @@ Namespace vCardDAL
                 End If
                 Me.values.Add(Me.GetStringValue)
             Else 'I don't know the property, I get the label string, and I get all properties, mixed in ";" and "type"
-                TypeStr = TypeStr.Replace("item", "") 'This is for example, to clean "item1.*" properties used by 4sync
+                TypeStr = TypeStr.Replace("ITEM", "") 'This is for example, to clean "item1.*" properties used by 4sync
                 Dim i As Integer = TypeStr.IndexOf("."c)
                 If i >= 0 Then
                     Me.displaylabel = TypeStr.Substring(0, i)
@@ -777,9 +777,9 @@ Namespace vCardDAL
                         Integer.TryParse(str, valueParam)
                     ElseIf str.StartsWith("VALUE=") Then
                         str = str.Substring("VALUE=".Length)
-                        If vCardVersion = 4 AndAlso str.StartsWith("uri:") Then
+                        If vCardVersion = 4 AndAlso str.StartsWith("URI") Then
                             Me.valuelocation = ValueLocations.URI
-                        ElseIf str.StartsWith("url:") Then
+                        ElseIf str.StartsWith("URL") Then
                             Me.valuelocation = ValueLocations.URL
                         End If
                     ElseIf str.StartsWith("TYPE=") Then
