@@ -26,8 +26,7 @@ Public Class frmRenameFormattedName
         ' reusable.
         e.Cancel = True
         Me.Hide()
-        ' Mono enables the windows that a dialog disabled again only when the dialog really closes.
-        For Each f As Form In Application.OpenForms : f.Enabled = True : Next
+        EnableOpenForms()
     End Sub
 
     Private Sub RenameFiles(ByVal worker As System.ComponentModel.BackgroundWorker, ByVal e As DoWorkEventArgs)

@@ -50,8 +50,7 @@ Public Class frmSettings
         ' controls keep whatever was typed until reset.
         e.Cancel = True
         Me.Hide()
-        ' Mono enables the windows that a dialog disabled again only when the dialog really closes.
-        For Each f As Form In Application.OpenForms : f.Enabled = True : Next
+        EnableOpenForms()
 
     End Sub
 

@@ -80,8 +80,7 @@ Public MustInherit Class frmWorkFolderTool
         ' Only hidden, so the instance that frmMain keeps can be shown again.
         e.Cancel = True
         Hide()
-        ' Mono enables the windows that a dialog disabled again only when the dialog really closes.
-        For Each f As Form In Application.OpenForms : f.Enabled = True : Next
+        EnableOpenForms()
     End Sub
 End Class
 

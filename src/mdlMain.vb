@@ -69,6 +69,14 @@ Public Module mdlMain
     End Sub
 
     ''' <summary>
+    ''' Enables every open window again. Mono does so for the windows that a dialog disabled only
+    ''' when the dialog really closes, so a dialog that cancels its closing and hides calls this.
+    ''' </summary>
+    Public Sub EnableOpenForms()
+        For Each f As Form In Application.OpenForms : f.Enabled = True : Next
+    End Sub
+
+    ''' <summary>
     ''' Opens a document, folder or link with the program that the desktop gives it, as Browse Folder
     ''' does, through Explorer.
     ''' </summary>
