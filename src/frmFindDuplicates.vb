@@ -95,11 +95,11 @@ Public Class frmFindDuplicates
         noContinue = False
 
         Dim I As Integer = 1
-        Dim firstItem As myListViewItem = Me.GetItem(0)
+        Dim firstRow As myListViewItem = Me.GetItem(0)
         While I < lvwView.Items.Count
             Dim actItem As myListViewItem = Me.GetItem(I)
-            If actItem.a.FileInfo.FullName = firstItem.a.FileInfo.FullName AndAlso actItem.b.FileInfo.FullName = firstItem.b.FileInfo.FullName AndAlso actItem.aindex = firstItem.aindex AndAlso actItem.bindex = firstItem.bindex Then
-                If current_aitem Is actItem.bitem Then
+            If actItem.firstStream.FileInfo.FullName = firstRow.firstStream.FileInfo.FullName AndAlso actItem.secondStream.FileInfo.FullName = firstRow.secondStream.FileInfo.FullName AndAlso actItem.firstCardIndex = firstRow.firstCardIndex AndAlso actItem.secondCardIndex = firstRow.secondCardIndex Then
+                If current_aitem Is actItem.secondItem Then
                     noContinue = True
                     Exit While
                 End If
@@ -147,22 +147,22 @@ Public Class frmFindDuplicates
             Dim item_temp As vCardDAL.vItem
 
 
-            If Doppeleintrag.a.FileInfo.Exists = True AndAlso Doppeleintrag.b.FileInfo.Exists = True Then
+            If Doppeleintrag.firstStream.FileInfo.Exists = True AndAlso Doppeleintrag.secondStream.FileInfo.Exists = True Then
 
-                For Each item In Doppeleintrag.b.vCardCollection(Doppeleintrag.bindex).vitems
+                For Each item In Doppeleintrag.secondStream.vCardCollection(Doppeleintrag.secondCardIndex).vitems
                     ' The item that caused the match and REV, VERSION, N, UID and FN are never
                     ' copied. The first card keeps its own identity and metadata.
-                    If item Is Doppeleintrag.bitem OrElse item.type = vCardDAL.Types.REV OrElse item.type = vCardDAL.Types.VERSION OrElse item.type = vCardDAL.Types.N OrElse item.type = vCardDAL.Types.UID OrElse item.type = vCardDAL.Types.FN OrElse Me.CheckForDuplicator(item) = True Then
+                    If item Is Doppeleintrag.secondItem OrElse item.type = vCardDAL.Types.REV OrElse item.type = vCardDAL.Types.VERSION OrElse item.type = vCardDAL.Types.N OrElse item.type = vCardDAL.Types.UID OrElse item.type = vCardDAL.Types.FN OrElse Me.CheckForDuplicator(item) = True Then
                         Continue For
 
                     Else
 
                         ' The first file is read again for each item so that additions saved for
                         ' earlier items count as already present.
-                        Dim aCry As New vCardDAL.vCardStream(Doppeleintrag.a.FileInfo.FullName)
+                        Dim aCry As New vCardDAL.vCardStream(Doppeleintrag.firstStream.FileInfo.FullName)
                         ' The first file may now hold fewer cards than when it was scanned. In
                         ' that case this item is skipped.
-                        If Doppeleintrag.aindex >= aCry.vCardCollection.Count Then
+                        If Doppeleintrag.firstCardIndex >= aCry.vCardCollection.Count Then
                             Continue For
                         End If
 
@@ -170,7 +170,7 @@ Public Class frmFindDuplicates
                         gleicher_Eintrag = False
 
 
-                        For Each item_temp In aCry.vCardCollection(Doppeleintrag.aindex).vitems
+                        For Each item_temp In aCry.vCardCollection(Doppeleintrag.firstCardIndex).vitems
 
                             If chkMAIL.Checked = True AndAlso item_temp.type = vCardDAL.Types.EMAIL AndAlso item.type = vCardDAL.Types.EMAIL Then
 
@@ -204,7 +204,7 @@ Public Class frmFindDuplicates
                         Else
                             ' Saved immediately, with the second card's encoding, so the next
                             ' re-read sees this item.
-                            aCry.vCardCollection(Doppeleintrag.aindex).Add(item.ToString, item.encoding)
+                            aCry.vCardCollection(Doppeleintrag.firstCardIndex).Add(item.ToString, item.encoding)
                             aCry.Save()
 
                         End If
@@ -216,7 +216,7 @@ Public Class frmFindDuplicates
 
                 ' A second file is deleted only when it holds a single card. Files with more cards
                 ' keep the merged card as well.
-                If Doppeleintrag.b.vCardCollection.Count = 1 Then Doppeleintrag.b.FileInfo.Delete()
+                If Doppeleintrag.secondStream.vCardCollection.Count = 1 Then Doppeleintrag.secondStream.FileInfo.Delete()
 
             End If
 
@@ -224,15 +224,15 @@ Public Class frmFindDuplicates
             Dim oldfile As vCardDAL.vCardStream
             Dim newfile As vCardDAL.vCardStream
             Dim actItem As myListViewItem
-            oldfile = Doppeleintrag.a
-            newfile = Doppeleintrag.b
+            oldfile = Doppeleintrag.firstStream
+            newfile = Doppeleintrag.secondStream
             ' Removes every leading row for the same card pair, since the loop above already
             ' merged everything that pair could add. This relies on rows of one pair being
             ' contiguous, which holds because CheckForDuplicates finishes one card pair before
             ' starting the next.
             While lvwView.Items.Count > 0
                 actItem = GetItem(0)
-                If actItem.a.FileInfo.FullName <> oldfile.FileInfo.FullName OrElse actItem.b.FileInfo.FullName <> newfile.FileInfo.FullName OrElse actItem.aindex <> Doppeleintrag.aindex OrElse actItem.bindex <> Doppeleintrag.bindex Then
+                If actItem.firstStream.FileInfo.FullName <> oldfile.FileInfo.FullName OrElse actItem.secondStream.FileInfo.FullName <> newfile.FileInfo.FullName OrElse actItem.firstCardIndex <> Doppeleintrag.firstCardIndex OrElse actItem.secondCardIndex <> Doppeleintrag.secondCardIndex Then
                     Exit While
                 End If
 
@@ -356,12 +356,12 @@ Public Class frmFindDuplicates
     Private Sub AddItem(ByRef a As vCardDAL.vCardStream, ByRef b As vCardDAL.vCardStream, ByVal X As Integer, ByVal y As Integer, ByVal objA As vCardDAL.vItem, ByVal objB As vCardDAL.vItem, ByVal Name_Identifier As String)
         Dim Add As myListViewItem
         Add = New myListViewItem
-        Add.a = a
-        Add.aitem = objA
-        Add.aindex = X
-        Add.b = b
-        Add.bindex = y
-        Add.bitem = objB
+        Add.firstStream = a
+        Add.firstItem = objA
+        Add.firstCardIndex = X
+        Add.secondStream = b
+        Add.secondCardIndex = y
+        Add.secondItem = objB
         Add.Text = a.FileInfo.Name & " --- " & b.FileInfo.Name
         Add.SubItems.Add(Name_Identifier)
         Me.AddItemToListView(Add)
@@ -416,8 +416,8 @@ Public Class frmFindDuplicates
             ' Without a creating frmMain, double-click opens nothing.
             If _Creator IsNot Nothing Then
                 ' Both cards of the pair are opened for editing, first card first.
-                _Creator.Edit_NewvCard(objMyLVWItem.a, objMyLVWItem.aindex)
-                _Creator.Edit_NewvCard(objMyLVWItem.b, objMyLVWItem.bindex)
+                _Creator.Edit_NewvCard(objMyLVWItem.firstStream, objMyLVWItem.firstCardIndex)
+                _Creator.Edit_NewvCard(objMyLVWItem.secondStream, objMyLVWItem.secondCardIndex)
             End If
 
         End If

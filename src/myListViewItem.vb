@@ -1,14 +1,14 @@
 Public Class myListViewItem
     Inherits ListViewItem
 
-    Public a As vCardDAL.vCardStream
+    Public firstStream As vCardDAL.vCardStream
     ''' <summary>
     ''' Nothing on an Integer yields 0, not an empty value.
     ''' </summary>
-    Public aindex As Integer = Nothing
-    Public aitem As vCardDAL.vItem
-    Public b As vCardDAL.vCardStream
-    Public bindex As Integer = Nothing
-    Public bitem As vCardDAL.vItem
+    Public firstCardIndex As Integer = Nothing
+    Public firstItem As vCardDAL.vItem
+    Public secondStream As vCardDAL.vCardStream
+    Public secondCardIndex As Integer = Nothing
+    Public secondItem As vCardDAL.vItem
 
 End Class
