@@ -131,7 +131,7 @@ Public Class frmFindDuplicates
     End Function
 
 
-    Private Sub GetNextItemAsync(ByVal aobjBackgroundWorker As BackgroundWorker, ByVal e As DoWorkEventArgs)
+    Private Sub MergeDuplicates(ByVal aobjBackgroundWorker As BackgroundWorker, ByVal e As DoWorkEventArgs)
 
         Dim current_progress As Long = 0
 
@@ -511,7 +511,7 @@ Public Class frmFindDuplicates
     Private Sub backgroundWorkerJoin_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles BackgroundWorkerJoin.DoWork
         EnableDisableControls(False)
         LockListView()
-        Me.GetNextItemAsync(Me.BackgroundWorkerJoin, e)
+        Me.MergeDuplicates(Me.BackgroundWorkerJoin, e)
     End Sub
 
 End Class

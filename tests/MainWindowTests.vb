@@ -423,7 +423,7 @@ Public Class ToolTests
             Assert.Contains("Phone ann.vcf+ann2.vcf", rows)
             Assert.DoesNotContain("Name ann.vcf+ann2.vcf", rows)
             ' The merge, from behind the registration check.
-            WorkFolder.CallPrivate(finder, "GetNextItemAsync", Worker, New DoWorkEventArgs(Nothing))
+            WorkFolder.CallPrivate(finder, "MergeDuplicates", Worker, New DoWorkEventArgs(Nothing))
             Assert.Empty(finder.lvwView.Items)
             Dim kept As String = If(File.Exists(Path.Combine(w.Folder, "bob.vcf")), "bob.vcf", "bob2.vcf")
             Assert.Contains("NOTE:met in Rome", w.Read(kept))
@@ -437,7 +437,7 @@ Public Class ToolTests
             Dim finder As New frmFindDuplicates(Nothing)
             finder.chkN.Checked = True
             WorkFolder.CallPrivate(finder, "CheckForDuplicates", Worker, New DoWorkEventArgs(Nothing))
-            WorkFolder.CallPrivate(finder, "GetNextItemAsync", Worker, New DoWorkEventArgs(Nothing))
+            WorkFolder.CallPrivate(finder, "MergeDuplicates", Worker, New DoWorkEventArgs(Nothing))
             Assert.Contains({w.Read("a.vcf"), w.Read("b.vcf")}, Function(t) t.Contains("NOTE:met in Rome") AndAlso t.Contains("URL:http://bob.example"))
         End Using
     End Sub
