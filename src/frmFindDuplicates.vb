@@ -90,7 +90,7 @@ Public Class frmFindDuplicates
     ''' given item of the second card is the matching item of another such row, so that value is not
     ''' copied into the first card.
     ''' </summary>
-    Private Function CheckForDuplicator(ByVal current_aitem As vCardDAL.vItem) As Boolean
+    Private Function MatchesOtherRow(ByVal item As vCardDAL.vItem) As Boolean
         Dim noContinue As Boolean
         noContinue = False
 
@@ -99,7 +99,7 @@ Public Class frmFindDuplicates
         While I < lvwView.Items.Count
             Dim actItem As myListViewItem = Me.GetItem(I)
             If actItem.firstStream.FileInfo.FullName = firstRow.firstStream.FileInfo.FullName AndAlso actItem.secondStream.FileInfo.FullName = firstRow.secondStream.FileInfo.FullName AndAlso actItem.firstCardIndex = firstRow.firstCardIndex AndAlso actItem.secondCardIndex = firstRow.secondCardIndex Then
-                If current_aitem Is actItem.secondItem Then
+                If item Is actItem.secondItem Then
                     noContinue = True
                     Exit While
                 End If
@@ -113,12 +113,12 @@ Public Class frmFindDuplicates
         Return noContinue
     End Function
 
-    Private Delegate Function GetFirstItemCallback(ByVal i As Integer) As myListViewItem
+    Private Delegate Function GetItemCallback(ByVal i As Integer) As myListViewItem
 
     Public Function GetItem(i As Integer) As myListViewItem
         Dim ret As myListViewItem
         If Me.InvokeRequired Then
-            Dim d As New GetFirstItemCallback(AddressOf GetItem)
+            Dim d As New GetItemCallback(AddressOf GetItem)
             ret = CType(Me.Invoke(d, New Object() {i}), myListViewItem)
 
         Else
@@ -152,17 +152,17 @@ Public Class frmFindDuplicates
                 For Each item In Doppeleintrag.secondStream.vCardCollection(Doppeleintrag.secondCardIndex).vitems
                     ' The item that caused the match and REV, VERSION, N, UID and FN are never
                     ' copied. The first card keeps its own identity and metadata.
-                    If item Is Doppeleintrag.secondItem OrElse item.type = vCardDAL.Types.REV OrElse item.type = vCardDAL.Types.VERSION OrElse item.type = vCardDAL.Types.N OrElse item.type = vCardDAL.Types.UID OrElse item.type = vCardDAL.Types.FN OrElse Me.CheckForDuplicator(item) = True Then
+                    If item Is Doppeleintrag.secondItem OrElse item.type = vCardDAL.Types.REV OrElse item.type = vCardDAL.Types.VERSION OrElse item.type = vCardDAL.Types.N OrElse item.type = vCardDAL.Types.UID OrElse item.type = vCardDAL.Types.FN OrElse Me.MatchesOtherRow(item) = True Then
                         Continue For
 
                     Else
 
                         ' The first file is read again for each item so that additions saved for
                         ' earlier items count as already present.
-                        Dim aCry As New vCardDAL.vCardStream(Doppeleintrag.firstStream.FileInfo.FullName)
+                        Dim rereadFirst As New vCardDAL.vCardStream(Doppeleintrag.firstStream.FileInfo.FullName)
                         ' The first file may now hold fewer cards than when it was scanned. In
                         ' that case this item is skipped.
-                        If Doppeleintrag.firstCardIndex >= aCry.vCardCollection.Count Then
+                        If Doppeleintrag.firstCardIndex >= rereadFirst.vCardCollection.Count Then
                             Continue For
                         End If
 
@@ -170,7 +170,7 @@ Public Class frmFindDuplicates
                         gleicher_Eintrag = False
 
 
-                        For Each item_temp In aCry.vCardCollection(Doppeleintrag.firstCardIndex).vitems
+                        For Each item_temp In rereadFirst.vCardCollection(Doppeleintrag.firstCardIndex).vitems
 
                             If chkMAIL.Checked = True AndAlso item_temp.type = vCardDAL.Types.EMAIL AndAlso item.type = vCardDAL.Types.EMAIL Then
 
@@ -204,8 +204,8 @@ Public Class frmFindDuplicates
                         Else
                             ' Saved immediately, with the second card's encoding, so the next
                             ' re-read sees this item.
-                            aCry.vCardCollection(Doppeleintrag.firstCardIndex).Add(item.ToString, item.encoding)
-                            aCry.Save()
+                            rereadFirst.vCardCollection(Doppeleintrag.firstCardIndex).Add(item.ToString, item.encoding)
+                            rereadFirst.Save()
 
                         End If
 
@@ -353,45 +353,45 @@ Public Class frmFindDuplicates
             Next
         Next
     End Sub
-    Private Sub AddItem(ByRef a As vCardDAL.vCardStream, ByRef b As vCardDAL.vCardStream, ByVal X As Integer, ByVal y As Integer, ByVal objA As vCardDAL.vItem, ByVal objB As vCardDAL.vItem, ByVal Name_Identifier As String)
-        Dim Add As myListViewItem
-        Add = New myListViewItem
-        Add.firstStream = a
-        Add.firstItem = objA
-        Add.firstCardIndex = X
-        Add.secondStream = b
-        Add.secondCardIndex = y
-        Add.secondItem = objB
-        Add.Text = a.FileInfo.Name & " --- " & b.FileInfo.Name
-        Add.SubItems.Add(Name_Identifier)
-        Me.AddItemToListView(Add)
+    Private Sub AddItem(ByRef first As vCardDAL.vCardStream, ByRef second As vCardDAL.vCardStream, ByVal firstCardIndex As Integer, ByVal secondCardIndex As Integer, ByVal firstItem As vCardDAL.vItem, ByVal secondItem As vCardDAL.vItem, ByVal Name_Identifier As String)
+        Dim row As myListViewItem
+        row = New myListViewItem
+        row.firstStream = first
+        row.firstItem = firstItem
+        row.firstCardIndex = firstCardIndex
+        row.secondStream = second
+        row.secondCardIndex = secondCardIndex
+        row.secondItem = secondItem
+        row.Text = first.FileInfo.Name & " --- " & second.FileInfo.Name
+        row.SubItems.Add(Name_Identifier)
+        Me.AddItemToListView(row)
 
     End Sub
-    Private Delegate Sub AddItemCallBack(ByVal a As myListViewItem)
+    Private Delegate Sub AddItemCallBack(ByVal row As myListViewItem)
 
 
 
-    Private Sub AddItemToListView(ByVal a As myListViewItem)
+    Private Sub AddItemToListView(ByVal row As myListViewItem)
         If InvokeRequired Then
             Dim d As New AddItemCallBack(AddressOf AddItemToListView)
             ' BeginInvoke does not wait, but the UI thread runs the queued additions in order, so
             ' rows keep the scan order.
-            BeginInvoke(d, New Object() {a})
+            BeginInvoke(d, New Object() {row})
         Else
 
-            lvwView.Items.Add(a)
+            lvwView.Items.Add(row)
         End If
     End Sub
 
-    Private Sub RemoveItem(ByVal a As myListViewItem)
+    Private Sub RemoveItem(ByVal row As myListViewItem)
         If InvokeRequired Then
             ' Reuses the add delegate because the signature is the same.
             Dim d As New AddItemCallBack(AddressOf RemoveItem)
             ' Invoke waits, so the row is gone before the next GetItem(0) reads the list.
-            Invoke(d, New Object() {a})
+            Invoke(d, New Object() {row})
         Else
 
-            lvwView.Items.Remove(a)
+            lvwView.Items.Remove(row)
         End If
     End Sub
 
@@ -492,7 +492,7 @@ Public Class frmFindDuplicates
     ''' Both workers finish here. A cancelled run resets the bar, and either way the list and
     ''' controls return.
     ''' </summary>
-    Private Sub backgroundWorkerAnale_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles backgroundWorkerAnalize.RunWorkerCompleted, BackgroundWorkerJoin.RunWorkerCompleted
+    Private Sub backgroundWorkerAnalize_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles backgroundWorkerAnalize.RunWorkerCompleted, BackgroundWorkerJoin.RunWorkerCompleted
         If e.Cancelled = True Then
             prgBar.Value = 0
         End If
