@@ -34,7 +34,7 @@ Public Class frmRenameFormattedName
         Dim files As FileInfo() = dir.GetFiles("")
         ' VB sizes arrays by upper bound, so the extra last slot stays Nothing and is never read.
         Dim streams(files.Length) As vCardStream
-        Dim i, cardIndex As Integer
+        Dim i As Integer
         Dim count As Long
 
         ' All files are parsed before any rename, so each FileInfo holds its pre-rename name.
@@ -47,9 +47,8 @@ Public Class frmRenameFormattedName
             ' Files with zero or several cards are skipped but still counted for progress.
             If streams(i).vCardCollection.Count = 1 Then
                 Dim newName As String = String.Empty
-                ' cardIndex is never assigned, so it stays 0, the only card.
-                If streams(i).vCardCollection(cardIndex).GetFN() <> "" Then
-                    Dim fnItem As vItem = streams(i).vCardCollection(cardIndex).Getitem(Types.FN)
+                If streams(i).vCardCollection(0).GetFN() <> "" Then
+                    Dim fnItem As vItem = streams(i).vCardCollection(0).Getitem(Types.FN)
                     If fnItem IsNot Nothing Then
                         newName = fnItem.GetStringValue().Replace("", "").Replace("", "").Replace("", "").Replace("", "").Replace("", "").Replace("", "").Replace("", "").Replace("", "") & ""
                         If newName <> streams(i).FileInfo.Name Then
