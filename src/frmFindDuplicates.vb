@@ -411,13 +411,13 @@ Public Class frmFindDuplicates
 
     Private Sub lvwView_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwView.DoubleClick
         If lvwView.FocusedItem IsNot Nothing Then
-            Dim objMyLVWItem As myListViewItem
-            objMyLVWItem = CType(lvwView.FocusedItem, myListViewItem)
+            Dim row As myListViewItem
+            row = CType(lvwView.FocusedItem, myListViewItem)
             ' Without a creating frmMain, double-click opens nothing.
             If _Creator IsNot Nothing Then
                 ' Both cards of the pair are opened for editing, first card first.
-                _Creator.Edit_NewvCard(objMyLVWItem.firstStream, objMyLVWItem.firstCardIndex)
-                _Creator.Edit_NewvCard(objMyLVWItem.secondStream, objMyLVWItem.secondCardIndex)
+                _Creator.Edit_NewvCard(row.firstStream, row.firstCardIndex)
+                _Creator.Edit_NewvCard(row.secondStream, row.secondCardIndex)
             End If
 
         End If
