@@ -221,18 +221,14 @@ Public Class frmFindDuplicates
             End If
 
 
-            Dim oldfile As vCardDAL.vCardStream
-            Dim newfile As vCardDAL.vCardStream
             Dim actItem As myListViewItem
-            oldfile = Doppeleintrag.firstStream
-            newfile = Doppeleintrag.secondStream
             ' Removes every leading row for the same card pair, since the loop above already
             ' merged everything that pair could add. This relies on rows of one pair being
             ' contiguous, which holds because CheckForDuplicates finishes one card pair before
             ' starting the next.
             While lvwView.Items.Count > 0
                 actItem = GetItem(0)
-                If actItem.firstStream.FileInfo.FullName <> oldfile.FileInfo.FullName OrElse actItem.secondStream.FileInfo.FullName <> newfile.FileInfo.FullName OrElse actItem.firstCardIndex <> Doppeleintrag.firstCardIndex OrElse actItem.secondCardIndex <> Doppeleintrag.secondCardIndex Then
+                If actItem.firstStream.FileInfo.FullName <> Doppeleintrag.firstStream.FileInfo.FullName OrElse actItem.secondStream.FileInfo.FullName <> Doppeleintrag.secondStream.FileInfo.FullName OrElse actItem.firstCardIndex <> Doppeleintrag.firstCardIndex OrElse actItem.secondCardIndex <> Doppeleintrag.secondCardIndex Then
                     Exit While
                 End If
 
