@@ -13,8 +13,6 @@ Partial Public Class frmMain
 
     Private thdImport As Threading.Thread
 
-    Private WithEvents frmFindDuplicatesPlus As frmFindDuplicates2
-
     Private Sub FindAVCardToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FindAVCardToolStripMenuItem.Click
         OpenFind()
     End Sub

@@ -9,9 +9,6 @@ Partial Public Class frmMain
     Private thrSync As Thread
     Private th As Thread
 
-    Private frmSettingsForm As frmSettings
-    Dim clr As Color
-
     Private Sub SplitSelectedItems()
 
         ' Split touches the list view and the folder watcher, so a call from a worker thread is

@@ -70,18 +70,12 @@ Partial Class frmMain
     Friend WithEvents staBar As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripStatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents ToolStripProgressBar As System.Windows.Forms.ToolStripProgressBar
-    Friend WithEvents LargeImageList As System.Windows.Forms.ImageList
-    Friend WithEvents SmallImageList As System.Windows.Forms.ImageList
-    Friend WithEvents fleSysWatcher As System.IO.FileSystemWatcher
     Friend WithEvents lvwView As ListViewPlus
-    Friend WithEvents FileName As System.Windows.Forms.ColumnHeader
-    Friend WithEvents N As System.Windows.Forms.ColumnHeader
     Friend WithEvents PHONE As System.Windows.Forms.ColumnHeader
     Friend WithEvents EMAIL As System.Windows.Forms.ColumnHeader
     Friend WithEvents picView As System.Windows.Forms.PictureBox
     Friend WithEvents BrowseFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripFilter As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ListViewContextMenuStrip As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
@@ -95,10 +89,6 @@ Partial Class frmMain
     Friend WithEvents fileCol1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents fileCol2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents fileCol3 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PHONEPREF As System.Windows.Forms.ColumnHeader
-    Friend WithEvents PHONEWORK As System.Windows.Forms.ColumnHeader
-    Friend WithEvents PHONEHOME As System.Windows.Forms.ColumnHeader
-    Friend WithEvents PHONECELL As System.Windows.Forms.ColumnHeader
     Friend WithEvents fileCol4 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents fileCol5 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents fileCol6 As System.Windows.Forms.ToolStripMenuItem

@@ -23,7 +23,6 @@ Partial Public Class frmMain
     Private Declare Function BitBlt Lib "gdi32.dll" (ByVal hdcDest As IntPtr, ByVal nXDest As Integer, ByVal nYDest As Integer, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hdcSrc As IntPtr, ByVal nXSrc As Integer, ByVal nYSrc As Integer, ByVal dwRop As Integer) As Long
     Private BackgroundLoadVcards As Thread
     Private LoadNewImages As Thread
-    Private frmSet As frmSettings
     Private BackColor1 As Color
     Private liteBlue As Color
     Private Color10 As Color
