@@ -83,9 +83,9 @@ Partial Class frmMain
         Me.staBar = New System.Windows.Forms.StatusStrip()
         Me.ToolStripStatusLabel = New System.Windows.Forms.ToolStripStatusLabel()
         Me.ToolStripProgressBar = New System.Windows.Forms.ToolStripProgressBar()
-        Me.imgsSFLv = New System.Windows.Forms.ImageList(Me.components)
-        Me.lvroIC = New System.Windows.Forms.ImageList(Me.components)
-        Me.watcher_folder = New System.IO.FileSystemWatcher()
+        Me.LargeImageList = New System.Windows.Forms.ImageList(Me.components)
+        Me.SmallImageList = New System.Windows.Forms.ImageList(Me.components)
+        Me.FolderWatcher = New System.IO.FileSystemWatcher()
         Me.picView = New System.Windows.Forms.PictureBox()
         Me.mnupopup = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.OpenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -109,7 +109,7 @@ Partial Class frmMain
         Me.MainMenu.SuspendLayout()
         Me.MainStrip.SuspendLayout()
         Me.staBar.SuspendLayout()
-        DirectCast(Me.watcher_folder, System.ComponentModel.ISupportInitialize).BeginInit()
+        DirectCast(Me.FolderWatcher, System.ComponentModel.ISupportInitialize).BeginInit()
         DirectCast(Me.picView, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.mnupopup.SuspendLayout()
         Me.SuspendLayout()
@@ -633,32 +633,32 @@ Partial Class frmMain
         Me.ToolStripProgressBar.Size = New System.Drawing.Size(117, 18)
         Me.ToolStripProgressBar.Visible = False
         '
-        'imgsSFLv
+        'LargeImageList
         '
-        Me.imgsSFLv.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
-        Me.imgsSFLv.ImageStream = CType(resources.GetObject("imgsSFLv.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.imgsSFLv.TransparentColor = System.Drawing.Color.Transparent
-        Me.imgsSFLv.Images.SetKeyName(0, "")
-        Me.imgsSFLv.Images.SetKeyName(1, "")
-        Me.imgsSFLv.Images.SetKeyName(2, "112_ArrowUp_Blue_24x24_72.png")
-        Me.imgsSFLv.Images.SetKeyName(3, "112_ArrowDown_Blue_24x24_72.png")
+        Me.LargeImageList.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
+        Me.LargeImageList.ImageStream = CType(resources.GetObject("LargeImageList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.LargeImageList.TransparentColor = System.Drawing.Color.Transparent
+        Me.LargeImageList.Images.SetKeyName(0, "")
+        Me.LargeImageList.Images.SetKeyName(1, "")
+        Me.LargeImageList.Images.SetKeyName(2, "112_ArrowUp_Blue_24x24_72.png")
+        Me.LargeImageList.Images.SetKeyName(3, "112_ArrowDown_Blue_24x24_72.png")
         '
-        'lvroIC
+        'SmallImageList
         '
-        Me.lvroIC.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
-        Me.lvroIC.ImageStream = CType(resources.GetObject("lvroIC.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        Me.lvroIC.TransparentColor = System.Drawing.Color.Transparent
-        Me.lvroIC.Images.SetKeyName(0, "")
-        Me.lvroIC.Images.SetKeyName(1, "")
-        Me.lvroIC.Images.SetKeyName(2, "112_ArrowUp_Blue_24x24_72.png")
-        Me.lvroIC.Images.SetKeyName(3, "112_ArrowDown_Blue_24x24_72.png")
+        Me.SmallImageList.ColorDepth = System.Windows.Forms.ColorDepth.Depth8Bit
+        Me.SmallImageList.ImageStream = CType(resources.GetObject("SmallImageList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.SmallImageList.TransparentColor = System.Drawing.Color.Transparent
+        Me.SmallImageList.Images.SetKeyName(0, "")
+        Me.SmallImageList.Images.SetKeyName(1, "")
+        Me.SmallImageList.Images.SetKeyName(2, "112_ArrowUp_Blue_24x24_72.png")
+        Me.SmallImageList.Images.SetKeyName(3, "112_ArrowDown_Blue_24x24_72.png")
         '
-        'watcher_folder
+        'FolderWatcher
         '
-        Me.watcher_folder.EnableRaisingEvents = True
-        Me.watcher_folder.Filter = "*"
-        Me.watcher_folder.NotifyFilter = CType((System.IO.NotifyFilters.FileName Or System.IO.NotifyFilters.LastWrite), System.IO.NotifyFilters)
-        Me.watcher_folder.SynchronizingObject = Me
+        Me.FolderWatcher.EnableRaisingEvents = True
+        Me.FolderWatcher.Filter = "*"
+        Me.FolderWatcher.NotifyFilter = CType((System.IO.NotifyFilters.FileName Or System.IO.NotifyFilters.LastWrite), System.IO.NotifyFilters)
+        Me.FolderWatcher.SynchronizingObject = Me
         '
         'picView
         '
@@ -754,12 +754,12 @@ Partial Class frmMain
         Me.lvwView.FontTitleCol = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point)
         Me.lvwView.FontTitleDoc = New System.Drawing.Font("Microsoft Sans Serif", 14.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point)
         Me.lvwView.HideSelection = False
-        Me.lvwView.LargeImageList = Me.imgsSFLv
+        Me.lvwView.LargeImageList = Me.LargeImageList
         Me.lvwView.Location = New System.Drawing.Point(0, 49)
         Me.lvwView.Margin = New System.Windows.Forms.Padding(4, 3, 4, 3)
         Me.lvwView.Name = "lvwView"
         Me.lvwView.Size = New System.Drawing.Size(547, 334)
-        Me.lvwView.SmallImageList = Me.lvroIC
+        Me.lvwView.SmallImageList = Me.SmallImageList
         Me.lvwView.TabIndex = 13
         Me.lvwView.Title = ""
         Me.lvwView.UseCompatibleStateImageBehavior = False
@@ -825,7 +825,7 @@ Partial Class frmMain
         Me.MainStrip.PerformLayout()
         Me.staBar.ResumeLayout(False)
         Me.staBar.PerformLayout()
-        DirectCast(Me.watcher_folder, System.ComponentModel.ISupportInitialize).EndInit()
+        DirectCast(Me.FolderWatcher, System.ComponentModel.ISupportInitialize).EndInit()
         DirectCast(Me.picView, System.ComponentModel.ISupportInitialize).EndInit()
         Me.mnupopup.ResumeLayout(False)
         Me.ResumeLayout(False)

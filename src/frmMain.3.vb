@@ -36,7 +36,7 @@ Partial Public Class frmMain
                     If a.vCardCollection.Count > 15 AndAlso b = False Then
                         b = True
                         ' disable folderwatcher events
-                        watcher_folder.EnableRaisingEvents = False
+                        FolderWatcher.EnableRaisingEvents = False
                         ' lock ui
                         LockListView()
                     End If
@@ -391,12 +391,12 @@ Partial Public Class frmMain
 
             vCardDAL.vItem.UTF8ByDefaultOnVersion3 = Options.UTF8ByDefaultOnVersion3
 
-            imgsSFLv.Images.Add(SystemIcons.Error)
-            lvroIC.Images.Add(SystemIcons.Error)
+            LargeImageList.Images.Add(SystemIcons.Error)
+            SmallImageList.Images.Add(SystemIcons.Error)
 
             ' The path must be set before RefreshData, because the reload turns the watcher's
             ' events back on.
-            watcher_folder.Path = Options.workFolder.FullName
+            FolderWatcher.Path = Options.workFolder.FullName
             RefreshData()
         Catch ex As Exception
             MessageBox(ex.Message, CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(137847912 Xor 137833212), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -404,7 +404,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub FolderWatcher_Changed(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs) Handles watcher_folder.Changed, watcher_folder.Created, watcher_folder.Deleted
+    Private Sub FolderWatcher_Changed(ByVal sender As Object, ByVal e As System.IO.FileSystemEventArgs) Handles FolderWatcher.Changed, FolderWatcher.Created, FolderWatcher.Deleted
 
         If e.ChangeType <> WatcherChangeTypes.Deleted Then
             Try
@@ -444,7 +444,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub FolderWatcher_Renamed(ByVal sender As Object, ByVal e As System.IO.RenamedEventArgs) Handles watcher_folder.Renamed
+    Private Sub FolderWatcher_Renamed(ByVal sender As Object, ByVal e As System.IO.RenamedEventArgs) Handles FolderWatcher.Renamed
 
         Try
             ' Same size-settling wait as for changes. On failure the old name is not removed
@@ -500,7 +500,7 @@ Partial Public Class frmMain
 
             ' Watcher events are off during the reload so files being listed aren't also added by
             ' events. They are turned back on even if loading failed.
-            watcher_folder.EnableRaisingEvents = False
+            FolderWatcher.EnableRaisingEvents = False
 
             'Load the files in the view
             Try
@@ -518,7 +518,7 @@ Partial Public Class frmMain
             Catch ex As Exception
                 MessageBox(ex.Message, CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-(-1999716373) Xor 1999726797), MessageBoxButtons.OK, MessageBoxIcon.None)
             End Try
-            watcher_folder.EnableRaisingEvents = True
+            FolderWatcher.EnableRaisingEvents = True
 
             UnLockListView()
             SetStatusBar("")

@@ -105,9 +105,9 @@ Partial Class frmMain
     Friend WithEvents RenameFormattedNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FindDuplicatesPlusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FlatFieldToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents imgsSFLv As System.Windows.Forms.ImageList
-    Friend WithEvents lvroIC As System.Windows.Forms.ImageList
-    Friend WithEvents watcher_folder As System.IO.FileSystemWatcher
+    Friend WithEvents LargeImageList As System.Windows.Forms.ImageList
+    Friend WithEvents SmallImageList As System.Windows.Forms.ImageList
+    Friend WithEvents FolderWatcher As System.IO.FileSystemWatcher
     Friend WithEvents mnupopup As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents TitleDoc As System.Windows.Forms.ColumnHeader
     Friend WithEvents TitleCol As System.Windows.Forms.ColumnHeader

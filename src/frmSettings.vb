@@ -105,7 +105,7 @@ Public Class frmSettings
         End Try
 
         ' The watcher follows the new working folder, which is assigned to Options above.
-        Me.mCaller.watcher_folder.Path = Options.workFolder.FullName
+        Me.mCaller.FolderWatcher.Path = Options.workFolder.FullName
 
         ' Close only hides the form through the Closing handler, so the lines after it still run.
         Me.Close()

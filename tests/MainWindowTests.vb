@@ -91,7 +91,7 @@ Public Class WorkFolder
         frmMain.ChildForms.Clear()
         ' A closed window's folder watcher would go on reporting to it.
         For Each window As frmMain In Windows
-            window.watcher_folder.EnableRaisingEvents = False
+            window.FolderWatcher.EnableRaisingEvents = False
         Next
         ' Events already on their way are delivered before the windows go.
         Dim until As Date = Now.AddMilliseconds(300)
@@ -112,7 +112,7 @@ Public Class MainWindowTests
         Using w As New WorkFolder()
             w.Write("bad.vcf", "BEGIN:VCARD" & vbCrLf & "VERSION:3.0" & vbCrLf & "N:Bad;Bo" & vbCrLf)
             w.Open(4)
-            Assert.Equal(w.Window.imgsSFLv.Images.Count - 1, w.Row("BAD").ImageIndex)
+            Assert.Equal(w.Window.LargeImageList.Images.Count - 1, w.Row("BAD").ImageIndex)
             Assert.Equal("Ann Lee", w.Row("ANN").SubItems(1).Text)
             Assert.Equal("+49 30 1234", w.Row("ANN").SubItems(2).Text)
             Assert.Equal("Stone Bob", w.Row("BOB").SubItems(1).Text)
@@ -269,7 +269,7 @@ Public Class MainWindowTests
             WorkFolder.Answer("OK")
             w.Window.SettingsToolStripMenuItem.PerformClick()
             Assert.True(w.Window.Enabled)
-            Assert.Equal(other.Folder, w.Window.watcher_folder.Path)
+            Assert.Equal(other.Folder, w.Window.FolderWatcher.Path)
             WorkFolder.WaitFor(Function() w.Window.lvwView.Items.Count = 0)
         End Using
     End Sub
