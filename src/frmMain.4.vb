@@ -230,7 +230,7 @@ Partial Public Class frmMain
 
     Private Delegate Sub SetStatusBarCallback(ByVal [text] As String)
     Private Delegate Sub LockListViewCallback()
-    Private Delegate Sub SetTextCallback()
+    Private Delegate Sub UnLockListViewCallback()
     Private Delegate Sub SplitSelectedItemsCallback()
 
     ''' <summary>
@@ -269,7 +269,7 @@ Partial Public Class frmMain
 
     Private Sub UnLockListView()
         If Me.InvokeRequired Then
-            Dim d As New SetTextCallback(AddressOf UnLockListView)
+            Dim d As New UnLockListViewCallback(AddressOf UnLockListView)
             Me.Invoke(d, New Object() {})
         Else
             Me.lvwView.BackColor = Me.colorNormal
