@@ -20,35 +20,35 @@ Partial Public Class frmMain
 
             ' Set once, when the first file with more than 15 cards is met. From then on the
             ' watcher stays off and the UI stays locked until the split ends.
-            Dim b As Boolean = False
+            Dim locked As Boolean = False
 
             SetStatusBar(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-916235787 << 6 Xor 1490432422))
 
             ' Each pass handles item 0 and then deselects it at the bottom. The selection shrinks
             ' until the loop ends, and single-card items are only deselected.
             Do While lvwView.SelectedItems.Count <> 0
-                Dim a As vCardDAL.vCardStream = lvwView.SelectedItems(0).Tag
-                If a.vCardCollection.Count > 1 Then
+                Dim vcs As vCardDAL.vCardStream = lvwView.SelectedItems(0).Tag
+                If vcs.vCardCollection.Count > 1 Then
 
                     ' Smaller splits leave the watcher on, so each new file reaches the view
                     ' through its Created event. Large splits rely on the full reload at the end
                     ' instead.
-                    If a.vCardCollection.Count > 15 AndAlso b = False Then
-                        b = True
+                    If vcs.vCardCollection.Count > 15 AndAlso locked = False Then
+                        locked = True
                         ' disable folderwatcher events
                         FolderWatcher.EnableRaisingEvents = False
                         ' lock ui
                         LockListView()
                     End If
 
-                    For i As Integer = 0 To a.vCardCollection.Count - 1
+                    For i As Integer = 0 To vcs.vCardCollection.Count - 1
 
                         ' Name fallback order: formatted name, then structured name, then the
                         ' source file name plus the card index. The last form makes every card
                         ' still get a file name.
-                        Dim Nome As String = a.vCardCollection(i).GetFN()
-                        If Nome = "" Then Nome = a.vCardCollection(i).GetN()
-                        If Nome = "" Then Nome = Path.GetFileNameWithoutExtension(a.FileInfo.FullName) & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-2111764179 Xor -2111754435) & i & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(948285132 >> 3 Xor 118534265)
+                        Dim Nome As String = vcs.vCardCollection(i).GetFN()
+                        If Nome = "" Then Nome = vcs.vCardCollection(i).GetN()
+                        If Nome = "" Then Nome = Path.GetFileNameWithoutExtension(vcs.FileInfo.FullName) & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-2111764179 Xor -2111754435) & i & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(948285132 >> 3 Xor 118534265)
 
                         ' Strips a fixed set of substrings from the name before it is used as a
                         ' file name.
@@ -60,7 +60,7 @@ Partial Public Class frmMain
                         ' On a name clash a counter is added and raised until no file with that
                         ' name exists. For example, with the name and names carrying counters 1
                         ' and 2 taken, counter 3 is used.
-                        Do While File.Exists(a.FileInfo.Directory.FullName & filename)
+                        Do While File.Exists(vcs.FileInfo.Directory.FullName & filename)
                             x = x + 1
                             filename = CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(579303666 Xor 579294174) & Nome & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(64210511 Xor 64209413) & x & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-1495488057 + 528260830 Xor -967220329)
                         Loop
@@ -68,9 +68,9 @@ Partial Public Class frmMain
                         Try
                             ' i is the zero-based index of the card inside the source file; only
                             ' that card is written.
-                            a.SaveAs(a.FileInfo.Directory.FullName & filename, i)
+                            vcs.SaveAs(vcs.FileInfo.Directory.FullName & filename, i)
                         Catch ex As Exception
-                            MessageBox(ex.Message & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(1347682098 Xor 1347681250) & a.FileInfo.Directory.FullName & filename, CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-973515262 + 2129877539 Xor 1156356349), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox(ex.Message & CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(1347682098 Xor 1347681250) & vcs.FileInfo.Directory.FullName & filename, CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-973515262 + 2129877539 Xor 1156356349), MessageBoxButtons.OK, MessageBoxIcon.Error)
                             ' Exit Do leaves the outer selection loop, not just this file. The
                             ' remaining selected items stay selected and are not split, but the
                             ' unlock below still runs.
@@ -78,10 +78,10 @@ Partial Public Class frmMain
                         End Try
 
                         ' The log counts from one, so the third card of five shows as 3 of 5.
-                        SetStatusBar(String.Format(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-1213830037 - 749993350 Xor -1963842621), a.FileInfo.Name, i + 1, a.vCardCollection.Count))
+                        SetStatusBar(String.Format(CrmwSoFJF2fPibBLZKw.p8yUNlmpPE(-1213830037 - 749993350 Xor -1963842621), vcs.FileInfo.Name, i + 1, vcs.vCardCollection.Count))
                         ' DoEvents keeps the window painting during the split. In unlocked mode
                         ' the list is repainted; in locked mode only the progress bar is.
-                        If b = False Then
+                        If locked = False Then
                             lvwView.Refresh()
                             Application.DoEvents()
                         Else
@@ -96,7 +96,7 @@ Partial Public Class frmMain
             SetStatusBar("")
 
             ' unlock ui
-            If b = True Then
+            If locked = True Then
                 UnLockListView()
                 ' Called directly, not through RefreshData, so the reload runs on this thread. It
                 ' re-enables the watcher that was turned off above.
