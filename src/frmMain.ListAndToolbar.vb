@@ -107,8 +107,8 @@ Partial Public Class frmMain
 
 #Region "Aktualisiert Ansicht auf neue Daten"
 
-    Private Sub UpdateItem(ByVal a As vCardStream)
-        lvwView.UpdateItem(a)
+    Private Sub UpdateItem(ByVal vcs As vCardStream)
+        lvwView.UpdateItem(vcs)
         If Options.ImagePreview Then
             If lvwView.SelectedItems.Count > 0 Then
                 ' The handler never reads its event args, so passing Nothing just refreshes the

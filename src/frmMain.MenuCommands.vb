@@ -11,7 +11,7 @@ Imports Microsoft.Win32
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private thdImport As Threading.Thread
+    Private thdSplit As Threading.Thread
 
     Private Sub FindAVCardToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FindAVCardToolStripMenuItem.Click
         OpenFind()
@@ -205,9 +205,9 @@ Partial Public Class frmMain
         Else
             ' Splitting runs off the UI thread so the form stays responsive. IsBackground lets the
             ' process exit without waiting for it.
-            thdImport = New Threading.Thread(AddressOf SplitSelectedItems)
-            thdImport.IsBackground = True
-            thdImport.Start()
+            thdSplit = New Threading.Thread(AddressOf SplitSelectedItems)
+            thdSplit.IsBackground = True
+            thdSplit.Start()
         End If
     End Sub
 
