@@ -74,7 +74,7 @@ Partial Public Class frmDataView
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripTextSearch = New System.Windows.Forms.ToolStripTextBox()
         Me.ToolStripButtonSearch = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripButtonConvert = New System.Windows.Forms.ToolStripButton()
         Me.StatusMsg = New System.Windows.Forms.ToolStripStatusLabel()
         Me.Rev = New System.Windows.Forms.ToolStripStatusLabel()
         Me.Version = New System.Windows.Forms.ToolStripStatusLabel()
@@ -219,7 +219,7 @@ Partial Public Class frmDataView
         '
         'FormToolStrip
         '
-        Me.FormToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonSave, Me.ToolStripButtonRefresh, Me.ToolStripButtonDelete, Me.ToolStripSeparator1, Me.ToolStripButtonFirst, Me.ToolStripButtonPrev, Me.lblPos, Me.ToolStripButtonNext, Me.ToolStripButtonLast, Me.ToolStripSeparator2, Me.ToolStripButtonExit, Me.ToolStripSeparator3, Me.ToolStripTextSearch, Me.ToolStripButtonSearch, Me.ToolStripButton1})
+        Me.FormToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonSave, Me.ToolStripButtonRefresh, Me.ToolStripButtonDelete, Me.ToolStripSeparator1, Me.ToolStripButtonFirst, Me.ToolStripButtonPrev, Me.lblPos, Me.ToolStripButtonNext, Me.ToolStripButtonLast, Me.ToolStripSeparator2, Me.ToolStripButtonExit, Me.ToolStripSeparator3, Me.ToolStripTextSearch, Me.ToolStripButtonSearch, Me.ToolStripButtonConvert})
         Me.FormToolStrip.Name = "FormToolStrip"
         Me.ToolStripButtonSave.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.ToolStripButtonSave.Image = My.Resources.Resources.disk
@@ -265,10 +265,10 @@ Partial Public Class frmDataView
         Me.ToolStripButtonSearch.Image = My.Resources.Resources.zoom
         Me.ToolStripButtonSearch.Name = "ToolStripButtonSearch"
         Me.ToolStripButtonSearch.Text = "Search"
-        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.ToolStripButton1.Image = My.Resources.Resources.lightning
-        Me.ToolStripButton1.Name = "ToolStripButton1"
-        Me.ToolStripButton1.Text = "Convert Version 2 Cards"
+        Me.ToolStripButtonConvert.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.ToolStripButtonConvert.Image = My.Resources.Resources.lightning
+        Me.ToolStripButtonConvert.Name = "ToolStripButtonConvert"
+        Me.ToolStripButtonConvert.Text = "Convert Version 2 Cards"
         '
         'StatusBar
         '

@@ -390,8 +390,8 @@ Partial Public Class frmDataView
     End Sub
 #End Region
 
-    Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles _
-       ToolStripButton1.Click
+    Private Sub ToolStripButtonConvert_Click(ByVal sender As Object, ByVal e As EventArgs) Handles _
+       ToolStripButtonConvert.Click
         Dim i As Integer = 0
         Dim y As Integer = 1
         Dim fi As String = Me.vCardStream.FileInfo.DirectoryName

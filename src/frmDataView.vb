@@ -104,7 +104,7 @@ Partial Public Class frmDataView
     Friend WithEvents mnuGoToPrev As ToolStripMenuItem
     Friend WithEvents mnuGoToNext As ToolStripMenuItem
     Friend WithEvents mnuGoToLast As ToolStripMenuItem
-    Friend WithEvents ToolStripButton1 As ToolStripButton
+    Friend WithEvents ToolStripButtonConvert As ToolStripButton
     Friend WithEvents ToolsToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents mnuEraseEmptyEntries As ToolStripMenuItem
     Friend WithEvents mnuDeleteDuplicatesUIDs As ToolStripMenuItem

@@ -188,7 +188,7 @@ Public Class EditorTests
     <Fact>
     Public Sub ConvertVersion2CardsMovesEachIntoAFileOfItsOwn()
         Using w As New WorkFolder(False), f As frmDataView = CreatefrmCardView(New vCardStream(w.Write("two.vcf", Three.Replace("VERSION:3.0" & vbCrLf & "N:Poe;Max;;;", "VERSION:2.1" & vbCrLf & "N:Poe;Max"))), 0)
-            f.ToolStripButton1.PerformClick()
+            f.ToolStripButtonConvert.PerformClick()
             Assert.Contains("N:Poe;Max" & vbCrLf, w.Read("1kkk.vcf"))
             Assert.Equal(2, New vCardStream(Path.Combine(w.Folder, "two.vcf")).vCardCollection.Count)
         End Using
