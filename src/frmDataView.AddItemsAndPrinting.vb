@@ -159,7 +159,7 @@ Partial Public Class frmDataView
         font.Dispose() : myBrush.Dispose() : ssFormat.Dispose()
     End Sub
 
-    Private Sub mnuPrint_Click()
+    Private Sub Print_Dialog()
         Try
             ' Printing and preview are skipped when there are no cards.
             If vCardStream.vCardCollection.Count > 0 Then
@@ -177,7 +177,7 @@ Partial Public Class frmDataView
         End Try
     End Sub
 
-    Private Sub mnuPrintPreview_Click()
+    Private Sub PrintPreview_Dialog()
         Dim ppd As New PrintPreviewDialog()
         Try
             If vCardStream.vCardCollection.Count > 0 Then

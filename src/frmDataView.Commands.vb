@@ -7,7 +7,7 @@ Partial Public Class frmDataView
 
     Private HasChanged As Boolean
 
-    Private Sub BtnNext()
+    Private Sub ShowNext()
         ' Moving focus to the tool strip first makes the field being edited lose focus before
         ' HasChanged is read.
         FormToolStrip.Select()
@@ -27,14 +27,14 @@ Partial Public Class frmDataView
     End Sub
 
     Private Sub mnuGoToLast_Click(ByVal Sender As Object, ByVal e As EventArgs) Handles mnuGoToLast.Click
-        BtnLast_Click()
+        ShowLast()
     End Sub
 
     Private Sub BtnLast_Click(ByVal Sender As Object, ByVal e As EventArgs) Handles ToolStripButtonLast.Click
-        BtnLast_Click()
+        ShowLast()
     End Sub
 
-    Private Sub BtnLast_Click()
+    Private Sub ShowLast()
         FormToolStrip.Select()
         If HasChanged Then
             If MessageBox("MsgLast", "MsgTitleLast", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -357,7 +357,7 @@ Partial Public Class frmDataView
     End Sub
 
     Private Sub mnuPrintPreview_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuPrintPreview.Click
-        mnuPrintPreview_Click()
+        PrintPreview_Dialog()
     End Sub
 
     Private Sub mnuPageSetup_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuPageSetup.Click
@@ -374,7 +374,7 @@ Partial Public Class frmDataView
     End Sub
 
     Private Sub mnuPrint_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuPrint.Click
-        mnuPrint_Click()
+        Print_Dialog()
     End Sub
 
     Private Sub mnuCut_Click(ByVal a As Object, ByVal b As EventArgs) Handles mnuCut.Click

@@ -442,10 +442,10 @@ Partial Public Class frmDataView
         CreateFields()
     End Sub
     Private Sub mnuGoToNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuGoToNext.Click
-        BtnNext()
+        ShowNext()
     End Sub
     Private Sub ToolStripButtonNext_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButtonNext.Click
-        BtnNext()
+        ShowNext()
     End Sub
 
 #End Region
