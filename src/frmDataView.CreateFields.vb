@@ -11,7 +11,7 @@ Partial Public Class frmDataView
     ''' advances it by one ClientStep; the caller still adds its own row step. fieldWidth 0 means
     ''' fill the panel minus ClientLeft and 100 pixels.
     ''' </summary>
-    Private Sub CreateAndConfigureControl(item As Object, fieldValue As String, multiLine As Boolean, isReadOnly As Boolean, ByRef position As Integer, statusText As String, Optional offset As Integer = 0, Optional fieldWidth As Integer = 0, Optional valueIndex As Integer = 0)
+    Private Sub CreateFieldTextBox(item As Object, fieldValue As String, multiLine As Boolean, isReadOnly As Boolean, ByRef position As Integer, statusText As String, Optional offset As Integer = 0, Optional fieldWidth As Integer = 0, Optional valueIndex As Integer = 0)
         Dim box As New TextBoxPlusWithProps(item)
         If isReadOnly = True Then box.ReadOnly = True
         box.Top = position
@@ -136,44 +136,44 @@ Partial Public Class frmDataView
                     ' ClientLeft 100 gives Round(500 / 3) = 167 each.
                     Dim columnWidth As Long = Math.Round((pnlClient.Width - ClientLeft - 100) / 3)
                     ' Fields are read-only whenever the card has a vCardError.
-                    CreateAndConfigureControl(vItem, vItem.GetValue(0), False, vCard.vCardError > 0, position, StringCompanyName, 0, columnWidth, 0)
-                    CreateAndConfigureControl(vItem, vItem.GetValue(1), False, vCard.vCardError > 0, position, StringDepartment, columnWidth, columnWidth, 1)
-                    CreateAndConfigureControl(vItem, vItem.GetValue(2), False, vCard.vCardError > 0, position, StringOrganizationalUnit, 2 * columnWidth, columnWidth, 2)
+                    CreateFieldTextBox(vItem, vItem.GetValue(0), False, vCard.vCardError > 0, position, StringCompanyName, 0, columnWidth, 0)
+                    CreateFieldTextBox(vItem, vItem.GetValue(1), False, vCard.vCardError > 0, position, StringDepartment, columnWidth, columnWidth, 1)
+                    CreateFieldTextBox(vItem, vItem.GetValue(2), False, vCard.vCardError > 0, position, StringOrganizationalUnit, 2 * columnWidth, columnWidth, 2)
                     position += ClientStep
                 Case vCardDAL.Types.N
                     AddCaption(vItem.displaylabel, position, groupIndex)
-                    CreateAndConfigureControl(vItem, vItem.GetValue(0), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSurname & languageText, 0, 90, 0)
+                    CreateFieldTextBox(vItem, vItem.GetValue(0), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSurname & languageText, 0, 90, 0)
                     ' When quoted-printable boxes are multiline and push position down, this pulls
                     ' it back by one ClientStep so the next name part stays on the same row. The
                     ' last part keeps its extra step so the following row clears the taller boxes.
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateAndConfigureControl(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringName & languageText, 90, 90, 1)
+                    CreateFieldTextBox(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringName & languageText, 90, 90, 1)
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateAndConfigureControl(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringAdditionalnames & languageText, 180, 90, 2)
+                    CreateFieldTextBox(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringAdditionalnames & languageText, 180, 90, 2)
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateAndConfigureControl(vItem, vItem.GetValue(3), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringPrefixes & languageText, 270, 50, 3)
+                    CreateFieldTextBox(vItem, vItem.GetValue(3), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringPrefixes & languageText, 270, 50, 3)
                     If vItem.encoding = vCardDAL.Encoding.QuotedPrintable Then position -= ClientStep
-                    CreateAndConfigureControl(vItem, vItem.GetValue(4), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSuffixes & languageText, 320, 50, 4)
+                    CreateFieldTextBox(vItem, vItem.GetValue(4), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringSuffixes & languageText, 320, 50, 4)
                     position += ClientStep
                 Case vCardDAL.Types.ADR
                     AddCaption(vItem.displaylabel, position, groupIndex)
-                    CreateAndConfigureControl(vItem, vItem.GetValue(0), False, vCard.vCardError > 0, position, StringPostbox)
+                    CreateFieldTextBox(vItem, vItem.GetValue(0), False, vCard.vCardError > 0, position, StringPostbox)
                     ' Address lines are stacked with a smaller step than other rows.
                     position += ClientStep - ClientStepSmall
-                    CreateAndConfigureControl(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringExtension, 0, 0, 1)
+                    CreateFieldTextBox(vItem, vItem.GetValue(1), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringExtension, 0, 0, 1)
                     position += ClientStep - ClientStepSmall
-                    CreateAndConfigureControl(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringStreet, 0, 0, 2)
+                    CreateFieldTextBox(vItem, vItem.GetValue(2), (vItem.encoding = vCardDAL.Encoding.QuotedPrintable), vCard.vCardError > 0, position, StringStreet, 0, 0, 2)
                     position += ClientStep - ClientStepSmall
-                    CreateAndConfigureControl(vItem, vItem.GetValue(3), False, vCard.vCardError > 0, position, StringCity, 0, 0, 3)
+                    CreateFieldTextBox(vItem, vItem.GetValue(3), False, vCard.vCardError > 0, position, StringCity, 0, 0, 3)
                     position += ClientStep - ClientStepSmall
                     ' Region, zip code and country share one row at offsets 0, 100 and 150.
-                    CreateAndConfigureControl(vItem, vItem.GetValue(4), False, vCard.vCardError > 0, position, StringRegion, 0, 100, 4)
-                    CreateAndConfigureControl(vItem, vItem.GetValue(5), False, vCard.vCardError > 0, position, StringZipcode, 100, 50, 5)
-                    CreateAndConfigureControl(vItem, vItem.GetValue(6), False, vCard.vCardError > 0, position, StringCountry, 150, 160, 6)
+                    CreateFieldTextBox(vItem, vItem.GetValue(4), False, vCard.vCardError > 0, position, StringRegion, 0, 100, 4)
+                    CreateFieldTextBox(vItem, vItem.GetValue(5), False, vCard.vCardError > 0, position, StringZipcode, 100, 50, 5)
+                    CreateFieldTextBox(vItem, vItem.GetValue(6), False, vCard.vCardError > 0, position, StringCountry, 150, 160, 6)
                     position += ClientStep
                 Case vCardDAL.Types.FN
                     AddCaption(vItem.displaylabel, position, groupIndex)
-                    CreateAndConfigureControl(vItem, vItem.Value, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringFullName & languageText)
+                    CreateFieldTextBox(vItem, vItem.Value, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringFullName & languageText)
                     position += ClientStep
                 Case vCardDAL.Types.AGENT
                     AddFieldLink(StringAgent, position, vItem)
@@ -186,7 +186,7 @@ Partial Public Class frmDataView
                         'it is strange to show a photo that is located somewhere on a website
                         'so no preview, to prevent network transportations
                         AddCaption(vItem.displaylabel, position, groupIndex)
-                        CreateAndConfigureControl(vItem, vItem.GetStringValue, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringURL & languageText)
+                        CreateFieldTextBox(vItem, vItem.GetStringValue, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringURL & languageText)
                         position += ClientStep
                     Else
                         Dim cagb() As Byte
@@ -222,7 +222,7 @@ Partial Public Class frmDataView
                 Case vCardDAL.Types.SOUND
                     If vItem.valuelocation = vCardDAL.ValueLocations.URL Or vItem.valuelocation = vCardDAL.ValueLocations.URI Then
                         AddCaption(vItem.displaylabel, position, groupIndex)
-                        CreateAndConfigureControl(vItem, vItem.GetStringValue, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringSoundURL & languageText)
+                        CreateFieldTextBox(vItem, vItem.GetStringValue, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringSoundURL & languageText)
                         position += ClientStep
                     Else
                         AddFieldLink(StringSound, position, vItem)
