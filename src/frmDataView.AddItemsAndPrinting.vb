@@ -138,7 +138,7 @@ Partial Public Class frmDataView
     ''' Printing and previewing reuse the same document, so the counters of the PrintPage handler
     ''' are reset at the start of every run.
     ''' </summary>
-    Private Sub PrintDocument1_BeginPrint1(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles myDoc.BeginPrint
+    Private Sub myDoc_BeginPrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles myDoc.BeginPrint
         pageCounter = 0
         vCardPrintIndex = 0
         vItemIndex = 0

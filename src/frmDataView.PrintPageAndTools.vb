@@ -18,7 +18,7 @@ Partial Public Class frmDataView
     ''' Fills one page per call. Progress lives in vCardPrintIndex, vItemIndex and pageCounter,
     ''' which are fields so they carry over between pages of the same job.
     ''' </summary>
-    Private Sub InitializePageProgress(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles myDoc.PrintPage
+    Private Sub myDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles myDoc.PrintPage
         Dim topMargin As Integer = e.MarginBounds.Top
         Dim leftMargin As Integer = e.MarginBounds.Left
         Dim lineHeight As Integer = CInt(Font.GetHeight(e.Graphics))
