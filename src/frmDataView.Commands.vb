@@ -201,7 +201,7 @@ Partial Public Class frmDataView
             FinalRev = FinalRev.Insert(4, "-").Insert(7, "-").Insert(13, ":").Insert(16, ":")
         End If
 
-        StatusBar.Items.Item(1).Text = FinalRev
+        Rev.Text = FinalRev
     End Sub
 
     Public Sub UpdateREV()

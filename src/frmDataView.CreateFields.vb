@@ -129,7 +129,7 @@ Partial Public Class frmDataView
                     ' REV and VERSION are shown outside the panel and take no row.
                     REV_Update(vItem.Value)
                 Case vCardDAL.Types.VERSION
-                    StatusBar.Items(2).Text = vItem.Value
+                    Version.Text = vItem.Value
                 Case vCardDAL.Types.ORG
                     AddCaption(vItem.displaylabel, position, groupIndex)
                     ' ORG is split into three equal columns. For example, a 700 pixel panel with
