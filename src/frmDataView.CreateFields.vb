@@ -189,9 +189,9 @@ Partial Public Class frmDataView
                         CreateFieldTextBox(vItem, vItem.GetStringValue, vItem.encoding = vCardDAL.Encoding.QuotedPrintable, vCard.vCardError > 0, position, StringURL & languageText)
                         position += ClientStep
                     Else
-                        Dim cagb() As Byte
+                        Dim imageData() As Byte
                         Try
-                            cagb = vItem.GetByteValue
+                            imageData = vItem.GetByteValue
                         Catch ex As Exception
                             MessageBox(StringParsingException, StringError, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             ' An item whose bytes cannot be read gets no label, no box and no
@@ -206,7 +206,7 @@ Partial Public Class frmDataView
                         ' Image.FromStream needs its stream to stay open for as long as the image
                         ' is used, so this MemoryStream is left undisposed while the picture is
                         ' shown.
-                        Dim ms As New MemoryStream(cagb)
+                        Dim ms As New MemoryStream(imageData)
                         Try
                             Pic.Image = Image.FromStream(ms)
                         Catch ex As Exception
@@ -293,13 +293,13 @@ Partial Public Class frmDataView
             Select Case vItem.type
                 Case vCardDAL.Types.SOUND
                     'open sound
-                    Dim cagb() As Byte
-                    cagb = vItem.GetByteValue
+                    Dim soundData() As Byte
+                    soundData = vItem.GetByteValue
 
                     Dim strFileName As String = Path.GetTempFileName 'create a temporary filename
                     ' If there are no bytes, the temp file from GetTempFileName stays empty and
                     ' the copy opens an empty file.
-                    If cagb IsNot Nothing Then File.WriteAllBytes(strFileName, cagb)
+                    If soundData IsNot Nothing Then File.WriteAllBytes(strFileName, soundData)
 
                     ' Only the first SoundTypes property decides the extension. If the item has
                     ' none, the temp file is written but nothing is opened.

@@ -42,11 +42,10 @@ Partial Public Class frmDataView
         myDoc.DocumentName = vCardStream.FileInfo.Name
     End Sub
 
-    Private Sub AddCaption(ByVal caption As String, ByVal x As Integer, Optional ByVal colorIndex As Integer = 0)
+    Private Sub AddCaption(ByVal caption As String, ByVal y As Integer, Optional ByVal colorIndex As Integer = 0)
         Dim lblCaption As New Label
         lblCaption.Text = caption
-        ' x is used as the vertical position here.
-        lblCaption.Top = x + 3
+        lblCaption.Top = y + 3
         lblCaption.Left = 3
         lblCaption.Width = ClientLeft - 3
         lblCaption.Height = 25
@@ -57,10 +56,10 @@ Partial Public Class frmDataView
         Me.pnlClient.Controls.Add(lblCaption)
     End Sub
 
-    Private Sub AddFieldLink(ByVal Caption As String, ByVal x As Integer, ByVal vItem As vItem)
+    Private Sub AddFieldLink(ByVal Caption As String, ByVal y As Integer, ByVal vItem As vItem)
         Dim lbl As New LinkLabel
         lbl.Text = Caption
-        lbl.Top = x + 3
+        lbl.Top = y + 3
         lbl.Left = 3
         lbl.Width = ClientLeft - 3
         lbl.Tag = vItem

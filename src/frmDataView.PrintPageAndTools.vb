@@ -51,12 +51,12 @@ Partial Public Class frmDataView
         ' The footer is drawn starting at this line, so entries must end above it.
         Dim bottomMargin As Integer = e.MarginBounds.Bottom
         ' Print each line of the file. 
-        Dim file As New Resources.ResourceManager(GetType(frmMain))
+        Dim mainResources As New Resources.ResourceManager(GetType(frmMain))
         Dim imgList As New ImageList
         imgList.ImageSize = New Size(16, 16)
         ' The icon indices used below (1, 3, 4, 6, 7, 8) are positions in this image stream from
         ' frmMain's resources. Reordering those images changes the printed icons.
-        imgList.ImageStream = CType(file.GetObject("Menu_Edit_Normal.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        imgList.ImageStream = CType(mainResources.GetObject("Menu_Edit_Normal.ImageStream"), System.Windows.Forms.ImageListStreamer)
         imgList.TransparentColor = System.Drawing.Color.Transparent
         While vCardPrintIndex < vCardStream.vCardCollection.Count()
             Dim vCard As vCard = vCardStream.vCardCollection(vCardPrintIndex)
@@ -394,7 +394,7 @@ Partial Public Class frmDataView
        ToolStripButtonConvert.Click
         Dim i As Integer = 0
         Dim y As Integer = 1
-        Dim fi As String = Me.vCardStream.FileInfo.DirectoryName
+        Dim folder As String = Me.vCardStream.FileInfo.DirectoryName
         ' A version 2 card is removed after export, so i is not advanced and the card that moves
         ' into position i is checked next.
         While i < Me.vCardStream.vCardCollection.Count
@@ -426,7 +426,7 @@ Partial Public Class frmDataView
                 Next
                 ' Files are numbered from 1 in the card file's directory: 1kkk.vcf, 2kkk.vcf and
                 ' so on.
-                Common.SaveAs(fi & "\" & CStr(y) & "kkk.vcf")
+                Common.SaveAs(folder & "\" & CStr(y) & "kkk.vcf")
                 y += 1
 
                 SyncLock Me 'Das ist Wichtig wegen des Delete Single
