@@ -325,11 +325,10 @@ Partial Public Class frmDataView
         End If
 
         Dim found As Boolean = False
-        ' The same test picks the starting card, either the current one or the first. i is Object
-        ' and is converted with CInt where it is used as an index.
-        Dim i As Object = IIf(CStr(Control.ModifierKeys) + CStr(Keys.Control) = Keys.Control, vCardIndex, 0)
+        ' The same test picks the starting card, either the current one or the first.
+        Dim i As Integer = IIf(CStr(Control.ModifierKeys) + CStr(Keys.Control) = Keys.Control, vCardIndex, 0)
         While i < Me.vCardStream.vCardCollection.Count
-            ncard = Me.vCardStream.vCardCollection(CInt(i))
+            ncard = Me.vCardStream.vCardCollection(i)
             While start < ncard.vitems.Count
                 If ncard.vitems(start).FindText(findText) Then
                     nitem = ncard.vitems(start)
@@ -347,7 +346,7 @@ Partial Public Class frmDataView
         End While
 
         If found Then
-            Me.vCardIndex = CInt(i)
+            Me.vCardIndex = i
             CreateFields()
             ' Focuses the first text box tagged with the found item whose text contains the search
             ' text. When the walk leaves that item's controls, focus falls back to the first
