@@ -132,7 +132,6 @@ Partial Public Class frmDataView
 #Region "Printer"
 
     Private WithEvents myDoc As PrintDocument
-    Private liPreviousYPos, liPosition, gnLines As Integer
 
     ''' <summary>
     ''' Printing and previewing reuse the same document, so the counters of the PrintPage handler

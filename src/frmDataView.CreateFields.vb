@@ -3,7 +3,6 @@ Partial Public Class frmDataView
     Inherits System.Windows.Forms.Form
 
     Dim NotImportMode As Boolean 'indicates the mode of this form
-    Dim vItemChanged As Boolean
     Dim ShiftIsPressed As Boolean
 
     ''' <summary>

@@ -3,8 +3,6 @@ Imports vCardOrganizer.vCardDAL
 Partial Public Class frmDataView
     Inherits System.Windows.Forms.Form
 
-    Shared Colors() As Color
-    Dim AllowSearchFields As Boolean
     Public vCardIndex As Integer = 0
 
     Dim DeclinePropagateChanges As Boolean = False

@@ -6,7 +6,6 @@ Imports System.Text
 Partial Public Class frmDataView
     Inherits System.Windows.Forms.Form
 
-    Private isDataModified As Boolean
     Private vItemIndex As Integer
     Private vCardPrintIndex As Integer
     Private pageCounter As Integer

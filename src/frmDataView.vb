@@ -136,8 +136,6 @@ Partial Public Class frmDataView
 
     Public vCardStream As vCardDAL.vCardStream
 
-    Private bModified As Boolean
-
     Public Event UpdateItem As UpdateItemEventHandler
 
     Public Event StartSaving As StartSavingEventHandler
@@ -145,12 +143,6 @@ Partial Public Class frmDataView
     Public Event EndSaving As EndSavingEventHandler
 
     Private bGoToCloseHandler As Boolean
-    ''' <summary>
-    ''' Integer fields start at zero for each new form instance.
-    ''' </summary>
-    Private printPageNum As Integer
-    Private breakPoint As Integer
-    Private nmbOfPages As Integer
 
     Private newSplitBoxColor As Color
     Private oldSplitBoxColor As Color
