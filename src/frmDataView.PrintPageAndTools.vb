@@ -379,12 +379,12 @@ Partial Public Class frmDataView
        ToolStripTextSearch.Enter
         ' The back color on entry is kept in originalForeColor and restored on leave.
         Me.originalForeColor = ToolStripTextSearch.BackColor
-        CType(Me.ToolStripTextSearch, ToolStripControlHost).BackColor = Me.origColor
+        Me.ToolStripTextSearch.BackColor = Me.origColor
     End Sub
 
     Private Sub ToolStripTextSearch_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles _
      ToolStripTextSearch.Leave
-        CType(Me.ToolStripTextSearch, ToolStripControlHost).BackColor = Me.originalForeColor
+        Me.ToolStripTextSearch.BackColor = Me.originalForeColor
     End Sub
 #End Region
 
