@@ -401,7 +401,7 @@ Public Class frmFindDuplicates
             lvwView.Items.Clear()
             Me.backgroundWorkerAnalize.RunWorkerAsync()
         Else
-            mdlMain.MessageBox(Text_134, Text_022, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            mdlMain.MessageBox(StringChooseCriterion, StringFindDuplicates, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If
     End Sub
 
@@ -453,14 +453,14 @@ Public Class frmFindDuplicates
 
 
     Private Sub btnMerge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMerge.Click
-        If lvwView.Items.Count > 0 AndAlso mdlMain.MessageBox(Text_SummaryB, Text_048, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+        If lvwView.Items.Count > 0 AndAlso mdlMain.MessageBox(StringMergeAll, StringMerge, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             If frmMain.cHash.MungeDB = False Then
-                mdlMain.MessageBox(Text_190, Text_022, MessageBoxButtons.OK, MessageBoxIcon.None)
+                mdlMain.MessageBox(StringMergeNeedsRegistration, StringFindDuplicates, MessageBoxButtons.OK, MessageBoxIcon.None)
                 Exit Sub
             End If
             Me.BackgroundWorkerJoin.RunWorkerAsync()
         ElseIf lvwView.Items.Count <= 0 Then
-            mdlMain.MessageBox(Text_47, Text_022, MessageBoxButtons.OK, MessageBoxIcon.None)
+            mdlMain.MessageBox(StringNothingToMerge, StringFindDuplicates, MessageBoxButtons.OK, MessageBoxIcon.None)
 
         End If
 
