@@ -31,7 +31,7 @@ Namespace vCardDAL
 		Sub New(ByVal sr As StreamReader, ByRef line As String)
 			REM Decodes a BEGIN:VCARD .... END:VCARD
 
-			vCardError = 0
+			vCardError = vCardErrorCodes.NoError
 			' Parsing starts in pre-4 mode. The version 4 branches below take effect only if
 			' vCardVersion is 4 while the card is being read.
 			vCardVersion = 2
@@ -44,13 +44,13 @@ Namespace vCardDAL
 				Do
 					line = sr.ReadLine()
 					If line Is Nothing Then
-						vCardError = 99
+						vCardError = vCardErrorCodes.NoCard
 						Exit Sub
 					End If
 				Loop Until ((line.ToUpper).Replace(" ", "").StartsWith("BEGIN:VCARD") Or line Is Nothing)
 
 				If line Is Nothing Then
-					vCardError = 1
+					vCardError = vCardErrorCodes.ParseError
 					Exit Sub
 				End If
 
@@ -61,7 +61,7 @@ Namespace vCardDAL
 					line = sr.ReadLine()
 				Else
 					If line Is Nothing Then
-						vCardError = 1
+						vCardError = vCardErrorCodes.ParseError
 						Exit Sub
 					End If
 				End If
@@ -86,7 +86,7 @@ Namespace vCardDAL
 									nextline = sr.ReadLine()
 								Else
 									If nextline Is Nothing Then
-										vCardError = 1
+										vCardError = vCardErrorCodes.ParseError
 										Exit Sub
 									End If
 								End If
@@ -121,7 +121,7 @@ Namespace vCardDAL
 									nextline = sr.ReadLine()
 								Else
 									If nextline Is Nothing Then
-										vCardError = 1
+										vCardError = vCardErrorCodes.ParseError
 										Exit Sub
 									End If
 								End If
@@ -169,7 +169,7 @@ Namespace vCardDAL
 							REM Lee la linea cuando sigue.
 							line = sr.ReadLine
 							If line Is Nothing Then
-								vCardError = 1
+								vCardError = vCardErrorCodes.ParseError
 								Exit Sub
 							Else
 								item = item + vbCrLf + line
@@ -179,7 +179,7 @@ Namespace vCardDAL
 						' Read-ahead for the next item, as in the other branch.
 						line = sr.ReadLine
 						If line Is Nothing Then
-							vCardError = 1
+							vCardError = vCardErrorCodes.ParseError
 							Exit Sub
 						End If
 
@@ -209,7 +209,7 @@ Namespace vCardDAL
 						line = sr.ReadLine
 
 						If line Is Nothing Then
-							vCardError = 1
+							vCardError = vCardErrorCodes.ParseError
 							Exit Sub
 						End If
 
@@ -227,7 +227,7 @@ Namespace vCardDAL
 							line = sr.ReadLine
 
 							If line Is Nothing Then
-								vCardError = 1
+								vCardError = vCardErrorCodes.ParseError
 								Exit Sub
 							End If
 						Loop
@@ -238,7 +238,7 @@ Namespace vCardDAL
 							item += vbCrLf + line
 							line = sr.ReadLine
 							If line Is Nothing Then
-								vCardError = 1
+								vCardError = vCardErrorCodes.ParseError
 								Exit Sub
 							End If
 						End While
@@ -259,7 +259,7 @@ Namespace vCardDAL
 			Catch ex As Exception
 				' Any exception marks the card as failed, and the items read so far stay in
 				' vitems.
-				vCardError = 1
+				vCardError = vCardErrorCodes.ParseError
 			End Try
 
 

@@ -107,7 +107,7 @@ Public Class vCardStream
 					' The loop depends on the vCard constructor changing previous and stops once
 					' previous is Nothing. Cards flagged with vCardError 99 are dropped.
 					Dim myvcard As New vCard(read, previous)
-					If Not myvcard.vCardError = 99 Then
+					If Not myvcard.vCardError = vCard.vCardErrorCodes.NoCard Then
 						vCardCollection.Add(myvcard)
 					End If
 				Loop While previous IsNot Nothing

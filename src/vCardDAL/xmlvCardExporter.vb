@@ -47,7 +47,7 @@ Public Class xmlvCardExporter
     Public Overrides Sub ExportItem(ByRef item As vCardStream)
         ' The base call comes first: it keeps the card that GetField reads below.
         MyBase.ExportItem(item)
-        If item.vCardCollection.Count = 1 AndAlso item.vCardCollection.Item(0).vCardError = 0 Then
+        If item.vCardCollection.Count = 1 AndAlso item.vCardCollection.Item(0).vCardError = vCard.vCardErrorCodes.NoError Then
             Dim row As DataRow = tb.NewRow
             For Each i As String In keepItemsToCheck
                 Select Case i
@@ -93,7 +93,7 @@ Public Class xmlvCardAllExporter
     Public Sub ExportItem(ByRef item As vCardStream, Optional ungroup As Boolean = False)
         ' Only a stream holding exactly one card with no error is written. Anything else is
         ' skipped without notice.
-        If item.vCardCollection.Count = 1 AndAlso item.vCardCollection.Item(0).vCardError = 0 Then
+        If item.vCardCollection.Count = 1 AndAlso item.vCardCollection.Item(0).vCardError = vCard.vCardErrorCodes.NoError Then
             xmlWriter.WriteStartElement("vcard")
             For Each v As vItem In item.vCardCollection.Item(0).vitems
 
