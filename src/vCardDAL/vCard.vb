@@ -72,13 +72,13 @@ Namespace vCardDAL
 				Do
 
 					Dim item As String = line
-					Dim sync As Integer
+					Dim colon As Integer
 					If vCardVersion < 4 Then
 						' Before version 4, the name part ends at the first colon. Lines with no
 						' colon pull in the following lines, with their leading spaces trimmed,
 						' until a colon appears.
-						sync = item.IndexOf(":")
-						If sync = -1 Then
+						colon = item.IndexOf(":")
+						If colon = -1 Then
 							Dim nextline As String
 							Do
 								nextline = sr.ReadLine()
@@ -93,27 +93,27 @@ Namespace vCardDAL
 
 								item += nextline.TrimStart(" "c)
 
-								sync = item.IndexOf(":")
-							Loop Until (sync <> -1)
+								colon = item.IndexOf(":")
+							Loop Until (colon <> -1)
 						End If
 					Else
 						REM vCard4 support, where : is admitted in some vCards parts
-						sync = -1
-						Do Until sync <> -1
+						colon = -1
+						Do Until colon <> -1
 
-							Dim encloserbin As Boolean = False
+							Dim inQuotes As Boolean = False
 							' In version 4 a colon inside double quotes does not end the name
 							' part. For X;LABEL="a:b":v the split is at index 13, not 10.
 							For i As Integer = 0 To item.Length - 1
-								If Not encloserbin AndAlso item(i) = ":" Then
-									sync = i
+								If Not inQuotes AndAlso item(i) = ":" Then
+									colon = i
 									Exit For
 								ElseIf item(i) = Chr(34) Then
-									encloserbin = Not encloserbin
+									inQuotes = Not inQuotes
 								End If
 							Next
 
-							If sync = -1 Then
+							If colon = -1 Then
 								Dim nextline As String
 								nextline = sr.ReadLine()
 
@@ -136,12 +136,12 @@ Namespace vCardDAL
 					REM Comprueba encoding
 					Dim itemCharset As CharSet = CharSet.Normal
 
-					Dim charSetString As Integer = item.Substring(0, sync).ToUpper.IndexOf("CHARSET")
-					If charSetString <> -1 Then
+					Dim charSetIndex As Integer = item.Substring(0, colon).ToUpper.IndexOf("CHARSET")
+					If charSetIndex <> -1 Then
 						REM Busca fin del substring de CHARSET
-						Dim pICharSetBegin As Integer = charSetString + "CHARSET=".Length
+						Dim pICharSetBegin As Integer = charSetIndex + "CHARSET=".Length
 						Dim pIcharSetEnd As Integer
-						For pIcharSetEnd = pICharSetBegin To sync - 1
+						For pIcharSetEnd = pICharSetBegin To colon - 1
 							If item(pIcharSetEnd) = ":"c Or item(pIcharSetEnd) = ";" Then
 								Exit For
 							End If
@@ -160,7 +160,7 @@ Namespace vCardDAL
 					' A line ending in "=" (after trailing spaces and tabs are dropped) is a soft
 					' break. The next line is joined to it with CRLF, and the joined result is
 					' decoded as one value.
-					If item.Substring(0, sync).ToUpper.IndexOf("QUOTED-PRINTABLE") >= 0 Then
+					If item.Substring(0, colon).ToUpper.IndexOf("QUOTED-PRINTABLE") >= 0 Then
 
 
 						REM busca finales = al final y los une
@@ -183,11 +183,11 @@ Namespace vCardDAL
 							Exit Sub
 						End If
 
-						vitems.Add(New vItem(item, sync, Encoding.QuotedPrintable, itemCharset, Me))
+						vitems.Add(New vItem(item, colon, Encoding.QuotedPrintable, itemCharset, Me))
 
 					Else
 
-						Dim base64 As Integer = item.Substring(0, sync).ToUpper.IndexOf("BASE64")
+						Dim base64 As Integer = item.Substring(0, colon).ToUpper.IndexOf("BASE64")
 
 						Dim isbin As Integer
 						' For a version 4 photo, the BASE64 search runs up to the last "//". That
@@ -195,13 +195,13 @@ Namespace vCardDAL
 						If (vCardVersion = 4) AndAlso
 							(item.StartsWith("PHOTO") Or
 							item.StartsWith("item.Photo")) Then
-							Dim iemail As Integer = item.LastIndexOf("//")
+							Dim lastDoubleSlash As Integer = item.LastIndexOf("//")
 
-							If iemail <> -1 Then
-								base64 = item.Substring(0, iemail).ToUpper.IndexOf("BASE64")
+							If lastDoubleSlash <> -1 Then
+								base64 = item.Substring(0, lastDoubleSlash).ToUpper.IndexOf("BASE64")
 							End If
 						End If
-						isbin = item.Substring(0, sync).ToUpper.IndexOf("8BIT")
+						isbin = item.Substring(0, colon).ToUpper.IndexOf("8BIT")
 
 						' The line read here continues this item if it starts with a space (or a
 						' tab in version 4). For base64 it also continues the item if it has no
@@ -245,11 +245,11 @@ Namespace vCardDAL
 
 						' BASE64 wins over 8BIT when both appear.
 						If base64 >= 0 Then
-							vitems.Add(New vItem(item, sync, Encoding.Base64, itemCharset, Me))
+							vitems.Add(New vItem(item, colon, Encoding.Base64, itemCharset, Me))
 						ElseIf isbin >= 0 Then
-							vitems.Add(New vItem(item, sync, Encoding.BIT8, itemCharset, Me))
+							vitems.Add(New vItem(item, colon, Encoding.BIT8, itemCharset, Me))
 						Else
-							vitems.Add(New vItem(item, sync, Encoding.Normal, itemCharset, Me))
+							vitems.Add(New vItem(item, colon, Encoding.Normal, itemCharset, Me))
 						End If
 
 					End If
@@ -270,8 +270,8 @@ Namespace vCardDAL
 
 			' A line with no colon gets one, which makes an item with an empty value.
 			If strItem.IndexOf(":") = -1 Then strItem &= ":"
-			Dim sync As Integer = strItem.IndexOf(":")
-			Dim i As New vItem(strItem, sync, Encoding, CharSet.Normal, Me)
+			Dim colon As Integer = strItem.IndexOf(":")
+			Dim i As New vItem(strItem, colon, Encoding, CharSet.Normal, Me)
 			vitems.Add(i)
 		End Sub
 
