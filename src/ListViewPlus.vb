@@ -62,7 +62,7 @@ Public Class ListViewPlus
         If field = 0 Then Return Path.GetFileNameWithoutExtension(stream.FileInfo.Name)
         If stream.vCardCollection.Count = 0 OrElse field >= Fields.Length Then Return ""
         Dim card As vCard = stream.vCardCollection(0)
-        Dim text As String = card.vCardCollection(card.IndexOf(Fields(field))).GetValue()
+        Dim text As String = card.ItemAt(card.IndexOf(Fields(field))).GetValue()
         If field = 1 AndAlso text = "" Then text = card.GetN()
         Return text
     End Function

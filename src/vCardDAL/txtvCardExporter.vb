@@ -91,43 +91,43 @@ Public Class txtvCardExporter
             For Each str As String In itemsToExport
                 Select Case str
                     Case N
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(N.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(N.ToLower)).GetValue)
                     Case FN
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(FN.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(FN.ToLower)).GetValue)
                     Case TEL
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(TEL.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(TEL.ToLower)).GetValue)
                     Case TELWORK
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(TELWORK.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(TELWORK.ToLower)).GetValue)
                     Case TELHOME
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(TELHOME.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(TELHOME.ToLower)).GetValue)
                     Case TELCELL
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(TELCELL.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(TELCELL.ToLower)).GetValue)
                     Case TELPREF
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(TELPREF.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(TELPREF.ToLower)).GetValue)
                     Case EMAIL
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(EMAIL.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(EMAIL.ToLower)).GetValue)
                     Case ADDRESS_POA
                         ' The card is looked up by ADDRESS, not ADDRESS_POA. Parts 0 to 6 fill the
                         ' seven header columns.
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(0))
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(0))
                         sw.Write(delim)
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(1))
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(1))
                         sw.Write(delim)
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(2))
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(2))
                         sw.Write(delim)
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(3))
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(3))
                         sw.Write(delim)
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(4))
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(4))
                         sw.Write(delim)
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(5))
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(5))
                         sw.Write(delim)
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(6))
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(ADDRESS.ToLower)).GetValue(6))
                     Case URL
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(URL.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(URL.ToLower)).GetValue)
                     Case NOTE
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(NOTE.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(NOTE.ToLower)).GetValue)
                     Case BDAY
-                        sw.Write(item.vCardCollection(0).vCardCollection(item.vCardCollection(0).IndexOf(BDAY.ToLower)).GetValue)
+                        sw.Write(item.vCardCollection(0).ItemAt(item.vCardCollection(0).IndexOf(BDAY.ToLower)).GetValue)
                 End Select
                 If itemsToExport.IndexOf(str) <> itemsToExport.Count - 1 Then
                     sw.Write(delim)

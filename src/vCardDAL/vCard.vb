@@ -278,7 +278,7 @@ Namespace vCardDAL
 		''' <summary>
 		''' The item at index; -1 gives an empty item, whose GetValue is "".
 		''' </summary>
-		Public ReadOnly Property vCardCollection(ByVal index As Integer) As vItem
+		Public ReadOnly Property ItemAt(ByVal index As Integer) As vItem
 			Get
 				Return If(index = -1, New vItem(), vitems(index))
 			End Get

@@ -24,7 +24,7 @@ Public MustInherit Class vCardExporter
     ''' </summary>
     Protected Function GetField(ByVal name As String, Optional ByVal part As Integer = 0) As String
         Dim card As vCard = current.vCardCollection(0)
-        Return card.vCardCollection(card.IndexOf(name.ToLower)).GetValue(part)
+        Return card.ItemAt(card.IndexOf(name.ToLower)).GetValue(part)
     End Function
 End Class
 End Namespace
