@@ -359,7 +359,7 @@ Namespace vCardDAL
             ' version 4, a missing charset becomes UTF8. Later writes through setvalue then
             ' re-encode as UTF-8, while getTypesString still leaves the CHARSET parameter out for
             ' these versions.
-            If Me.UTF8ByDefaultOnVersion3 AndAlso charset = CharSet.None AndAlso vCardVersion = 3 Then
+            If UTF8ByDefaultOnVersion3 AndAlso charset = CharSet.None AndAlso vCardVersion = 3 Then
                 Me.charset = CharSet.UTF8
             End If
             If charset = CharSet.None AndAlso vCardVersion >= 4 Then
@@ -785,7 +785,7 @@ Namespace vCardDAL
                     ElseIf str.StartsWith("TYPE=") Then
                         str = str.Substring("TYPE=".Length)
                         If vCardVersion = 4 Then
-                            If Me.ValidV4TypesForTypeProperty.Contains(Me.type) Then
+                            If ValidV4TypesForTypeProperty.Contains(Me.type) Then
                                 If Me.type = Types.TEL Then
                                     If Not ParamsCheck(GetType(vPhoneType), GetType(vGeneralType), str, True) Then
                                         Me.propsReadOnly = True
