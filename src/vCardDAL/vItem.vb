@@ -190,7 +190,7 @@ Namespace vCardDAL
             If type = Types.UNKNOW AndAlso props.Count > 0 Then str.Append(props(0)) Else str.Append(type.ToString)
             ' For X types the display label follows "-", giving back the X- name the constructor
             ' read it from.
-            If type.ToString = Types.X.ToString Then
+            If type = Types.X Then
                 str.Append("-" & displaylabel)
             End If
             Select Case charset
