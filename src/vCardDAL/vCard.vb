@@ -522,7 +522,7 @@ Namespace vCardDAL
 
 			Dim i As Long = 0
 			Dim borr As Boolean = False
-			Dim actvitem As vItem, items As vItem
+			Dim actvitem As vItem, othervitem As vItem
 
 			REM here only deletes 1 element each time
 			Do While (i < vitems.Count)
@@ -534,13 +534,13 @@ Namespace vCardDAL
 					Dim deleted As Boolean = False
 					Dim j As Integer
 					For j = i + 1 To vitems.Count - 1
-						items = vitems.Item(j)
+						othervitem = vitems.Item(j)
 
 						REM If the same, remove, else jump
 						REM order is meaningless.
-						If (actvitem.type = items.type AndAlso
-							AreEqual(actvitem.Value, items.Value) AndAlso
-							ArrAreEqual(items.props, actvitem.props)) Then
+						If (actvitem.type = othervitem.type AndAlso
+							AreEqual(actvitem.Value, othervitem.Value) AndAlso
+							ArrAreEqual(othervitem.props, actvitem.props)) Then
 							vitems.RemoveAt(j)
 							borr = True
 							deleted = True
@@ -565,7 +565,7 @@ Namespace vCardDAL
 
 			Dim i As Long = 0
 			Dim borr As Boolean = False
-			Dim actvitem As vItem, items As vItem
+			Dim actvitem As vItem, othervitem As vItem
 
 			REM here only deletes 1 element each time
 			Do While (i < vitems.Count)
@@ -577,13 +577,13 @@ Namespace vCardDAL
 					Dim deleted As Boolean = False
 					Dim j As Integer
 					For j = i + 1 To vitems.Count - 1
-						items = vitems.Item(j)
+						othervitem = vitems.Item(j)
 
 						REM If the same, remove, else jump
 						REM order is meaningless.
-						If actvitem.type = items.type AndAlso
-							actvitem.GetValue(0).Trim.ToUpper.Replace("+", "").Replace(" ", "").Replace(".", "").Replace("(", "").Replace(")", "").Replace("/", "") = items.GetValue(0).Trim.ToUpper.Replace("+", "").Replace(" ", "").Replace(".", "").Replace("(", "").Replace(")", "").Replace("/", "") AndAlso
-							ArrAreEqual(items.props, actvitem.props) Then
+						If actvitem.type = othervitem.type AndAlso
+							actvitem.GetValue(0).Trim.ToUpper.Replace("+", "").Replace(" ", "").Replace(".", "").Replace("(", "").Replace(")", "").Replace("/", "") = othervitem.GetValue(0).Trim.ToUpper.Replace("+", "").Replace(" ", "").Replace(".", "").Replace("(", "").Replace(")", "").Replace("/", "") AndAlso
+							ArrAreEqual(othervitem.props, actvitem.props) Then
 							vitems.RemoveAt(j)
 							borr = True
 							deleted = True
@@ -608,7 +608,7 @@ Namespace vCardDAL
 		Public Function MergeBirthdate() As Boolean
 			Dim i As Long = 0
 			Dim borr As Boolean = False
-			Dim actvitem As vItem, items As vItem
+			Dim actvitem As vItem, othervitem As vItem
 
 			REM here only deletes 1 element each time
 			Do While (i < vitems.Count)
@@ -620,13 +620,13 @@ Namespace vCardDAL
 					Dim deleted As Boolean = False
 					Dim j As Integer
 					For j = i + 1 To vitems.Count - 1
-						items = vitems.Item(j)
+						othervitem = vitems.Item(j)
 
 						REM If the same, remove, else jump
 						REM order is meaningless.
-						If actvitem.type = items.type AndAlso
-							actvitem.GetValue(0).Replace("-", "").Trim = items.GetValue(0).Replace("-", "").Trim AndAlso
-							ArrAreEqual(items.props, actvitem.props) Then
+						If actvitem.type = othervitem.type AndAlso
+							actvitem.GetValue(0).Replace("-", "").Trim = othervitem.GetValue(0).Replace("-", "").Trim AndAlso
+							ArrAreEqual(othervitem.props, actvitem.props) Then
 							vitems.RemoveAt(j)
 							borr = True
 							deleted = True
