@@ -108,7 +108,7 @@ Partial Public Class frmDataView
             OrgImg.Dispose()
 
             ' An empty result adds nothing to the card.
-            Value = EncodeByte(ms.ToArray)
+            Value = Base64.Base64Encode(ms.ToArray)
             ms.Close()
             If Value = "" Then Exit Sub
 

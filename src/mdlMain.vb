@@ -114,8 +114,4 @@ Public Module mdlMain
         Return False
     End Function
 
-    Public Function EncodeByte(ByVal bytes() As Byte) As String
-        Return Base64.Base64Encode(bytes)
-    End Function
-
 End Module
